@@ -12,8 +12,9 @@ Public Class DataloggerMain
         Timer1.Interval = 1
         Timer1.Enabled = True
 
-        SystemTimeZoneName = System.TimeZoneInfo.Local.DisplayName
-        ' DisplayName is read as "(UTC+hh:mm)...". Character 5 is the sign (43 is "+"), 6-7 are
+        SystemTimeZoneName = "(UTC" & If(TimeZoneInfo.Local.BaseUtcOffset < TimeSpan.Zero, "-", "+") & TimeZoneInfo.Local.BaseUtcOffset.ToString("hh\:mm") & ")"
+        ' The name is built as Windows writes DisplayName, "(UTC+hh:mm)...", since Mono gives only
+        ' an abbreviation such as "UTC". Character 5 is the sign (43 is "+"), 6-7 are
         ' the hours and 9-10 are the minutes. Example: "(UTC-03:30)" gives H = -3 and M = 30, so
         ' the minutes keep no sign.
         If Asc(Mid(SystemTimeZoneName, 5, 1)) = 43 Then
