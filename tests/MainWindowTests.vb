@@ -22,6 +22,7 @@ Public Class MainWindowTests
     <InlineData("UTC", 0, 0)>
     Sub LoadReadsTimeZoneAsWindowsWritesIt(ByVal zone As String, ByVal hours As Integer, ByVal minutes As Integer)
         Dim before = Environment.GetEnvironmentVariable("TZ")
+        Dim hoursBefore = Global.SelmeZo.SysTimeZoneH, minutesBefore = Global.SelmeZo.SysTimeZoneM
         Environment.SetEnvironmentVariable("TZ", zone)
         TimeZoneInfo.ClearCachedData()
         Try
@@ -33,6 +34,8 @@ Public Class MainWindowTests
         Finally
             Environment.SetEnvironmentVariable("TZ", before)
             TimeZoneInfo.ClearCachedData()
+            Global.SelmeZo.SysTimeZoneH = hoursBefore
+            Global.SelmeZo.SysTimeZoneM = minutesBefore
         End Try
     End Sub
 
