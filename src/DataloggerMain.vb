@@ -209,7 +209,7 @@ ReTransmit:
             End If
 
         Catch ex As Exception
-            Throw ex
+            Return (False)
 
         End Try
 
@@ -291,7 +291,6 @@ ReTransmit:
             boolCaptured = False
             CSVOpen = False
         End If
-        Application.DoEvents()
     End Sub
 
     Private Sub MI2Strip2_Click(sender As System.Object, e As System.EventArgs) Handles MI2Strip2.Click
