@@ -747,7 +747,7 @@ Module GlobalVar
         i = 0
 
         For i = 0 To 3
-            ultemp >>= i * 4
+            ultemp = wHex >> (i * 4)
             If (ultemp And &HF) >= 10 Then
                 Return False
             End If
