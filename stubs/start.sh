@@ -13,6 +13,7 @@ shim="$root/stubs/ptyshim.so"
 cd "$root/src/bin/Debug"   # Mono opens the port "COM3" as a file in the current folder
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null || true' EXIT
+rm -f COM3 DEV3
 socat pty,raw,echo=0,link=COM3 pty,raw,echo=0,link=DEV3 & pids+=($!)
 for _ in $(seq 50); do [ -e DEV3 ] && break; sleep 0.1; done
 LD_PRELOAD="$shim" mono "$root/stubs/Logger/bin/Debug/LoggerStandIn.exe" DEV3 "$root/stubs/Logger/sample-memory.txt" > logger.log 2>&1 & pids+=($!)
