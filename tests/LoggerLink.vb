@@ -8,7 +8,8 @@ Imports System.Reflection
 ''' that folder (Mono opens "COM3" as a path) and the main window is shown (its Timer1 paces the port
 ''' code). While the link lives, every message box is answered with its first button and its text
 ''' kept in Messages. Dispose resets the program as its own Timer1 does, and ends socat and the
-''' stand-in. The test process needs LD_PRELOAD naming stubs/ptyshim.so (dotnet test -e LD_PRELOAD=...).
+''' stand-in. The test host needs LD_PRELOAD naming stubs/ptyshim.so:
+'''   dotnet test tests -- RunConfiguration.EnvironmentVariables.LD_PRELOAD=$PWD/stubs/ptyshim.so
 ''' </summary>
 Public Class LoggerLink
     Implements IDisposable
@@ -39,7 +40,7 @@ Public Class LoggerLink
 
     Sub New(Optional ByVal memoryLines As IEnumerable(Of String) = Nothing, Optional ByVal battery As Integer = 15)
         If Not If(Environment.GetEnvironmentVariable("LD_PRELOAD"), "").Contains("ptyshim") Then
-            Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim.so: Mono can't open a pseudo-terminal without it.")
+            Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim.so (dotnet test tests -- RunConfiguration.EnvironmentVariables.LD_PRELOAD=$PWD/stubs/ptyshim.so): Mono can't open a pseudo-terminal without it.")
         End If
         Forms.DataloggerMain.Show()
         Directory.CreateDirectory(Folder)
