@@ -38,12 +38,12 @@ Module LoggerStandIn
             Dim chunk(port.BytesToRead - 1) As Byte
             received.AddRange(chunk.Take(port.Read(chunk, 0, chunk.Length)))
             Do While received.Count > 0
-                Dim length = CommandLength(received(0))
-                If length > received.Count Then Exit Do
-                If length = 0 Then length = received.Count ' not a command: the whole lot is refused
+                Dim known = CommandLength(received(0))
+                If known > received.Count Then Exit Do
+                Dim length = If(known = 0, received.Count, known) ' not a command: the whole lot is refused
                 Dim command = received.GetRange(0, length).ToArray()
                 received.RemoveRange(0, length)
-                Dim reply = If(SumOf(command, length - 1) = command(length - 1), Answer(command, battery), New Byte() {&H5F})
+                Dim reply = If(known > 0 AndAlso SumOf(command, length - 1) = command(length - 1), Answer(command, battery), New Byte() {&H5F})
                 ReDim Preserve reply(reply.Length)
                 reply(reply.Length - 1) = SumOf(reply, reply.Length - 1)
                 port.Write(reply, 0, reply.Length)
@@ -76,7 +76,7 @@ Module LoggerStandIn
     Function Answer(ByVal command As Byte(), ByVal battery As Byte) As Byte()
         Select Case command(0)
             Case &H43 ' read page: &H43 and the page's 128 bytes; a page never written reads as erased flash
-                Dim number = command(1) Or command(2) << 8
+                Dim number = command(1) Or CInt(command(2)) << 8
                 Dim page = If(number < Memory.Count, Memory(number), Enumerable.Repeat(CByte(&HFF), 128).ToArray())
                 Return New Byte() {&H43}.Concat(page).ToArray()
             Case &H20, &H23 ' write page 0 or 1
@@ -88,7 +88,7 @@ Module LoggerStandIn
                 Dim last = Memory(2)
                 Dim count = last(3)
                 If count = 0 Then
-                    last = Memory(2 + (Memory(2)(0) Or Memory(2)(1) << 8))
+                    last = Memory(2 + (Memory(2)(0) Or CInt(Memory(2)(1)) << 8))
                     count = 62
                 End If
                 Return New Byte() {&H7D, last(2 + count * 2), last(3 + count * 2)}
