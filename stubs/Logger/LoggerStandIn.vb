@@ -6,6 +6,7 @@
 ' (see GlobalVar.vb): every command ends with the checksum (sum of its bytes + &HFF) And &HFF, so do
 ' the replies; a command with a wrong checksum gets &H5F (resend). Writes of pages 0 and 1 change the
 ' memory it holds. BATTERY is the level reported by &H3F (0 low, 1 enough, 15 high; 15 if left out).
+' It prints "ready" once the port is open, then each command and its reply.
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.IO.Ports
