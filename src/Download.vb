@@ -1844,9 +1844,8 @@ Public Class Download
             CategoryityPoint = 0
             strLoggerStamp = Nothing
 
-            ' Splitting on LF leaves the CR of each line end, so the last character is dropped
-            ' before comparing.
-            strdata = rowofdata(0).ToString : strdata = strdata.Remove(strdata.Length - 1) 'The last character is a line break, so remove it 
+            ' Splitting on LF leaves the CR of a CRLF line end, so it is taken off before comparing.
+            strdata = rowofdata(0).Replace(CStr(vbCr), "")
             If strdata <> labSumOfDLdata.Text Then              'labSumOfDLdata = "Summary of Downloaded Data:"
                 MsgBox("File format error")
                 Return False
