@@ -180,6 +180,7 @@ Public Class Download
         ' DaylightCHK changes GlobalVar.DownloadDateTime in place.
         DaylightCHK(GlobalVar.DownloadDateTime)
         FilterEvent = 0                      'After Re-Download, "filter" clear to none filter status
+        FilterEnable = False
         ' DownloadFlag is cleared here so that DownloadTabShow takes DLDateTime from this
         ' download. It is set again only when the download completes.
         GlobalVar.DownloadFlag = False
@@ -737,6 +738,7 @@ Public Class Download
         ' at the limit counts once, as a low alarm. With limit 5, a value of 5.0 is low and 5.1 is
         ' high.
         SpeaialAlarmCase = False
+        AlarmMax = 0 : AlarmMin = 0                                     'counts of this data only, not of an earlier download or file
         If chkbCH1MaxAlarm.Checked And chkbCH1MinAlarm.Checked Then
             If GlobalVar.DownloadSetting.iChHiAldata1 = GlobalVar.DownloadSetting.iChLoAldata1 Then
                 SpeaialAlarmCase = True
@@ -1354,8 +1356,10 @@ Public Class Download
                 End If
                 If GlobalVar.CSVOpen Then
                     TmpTable = GlobalVar.MainDataSet.CSVTable.Select(strSelect, strColumnSample)
+                    If FilterEvent = 2 Then GlobalVar.MainDataSet.CSVTable.Columns(2).ColumnName = strOldDestin
                 Else
                     TmpTable = GlobalVar.MainDataSet.DataTable1.Select(strSelect, strColumnSample)
+                    If FilterEvent = 2 Then GlobalVar.MainDataSet.DataTable1.Columns(2).ColumnName = strOldDestin
                 End If
                 i = 0
                 j = 0
@@ -1553,7 +1557,7 @@ Public Class Download
             '#############################################################
             'check if original time matched with shift time.
             ChangeDestinDT = Nothing
-            Dim strTmpDestin As String = ""
+            Dim strTmpDestin As String = If(GlobalVar.SysTimeZoneH > 0, "+", "")
             If GlobalVar.TotalPoint > GlobalVar.RealPoint Then
                 OriginDT = GlobalVar.MainDataSet.DataTable1.Rows(0)(1)
                 DestinDT = OriginDT

@@ -113,7 +113,7 @@ Public Class Report
         Dim SampInte As New Microsoft.Reporting.WinForms.ReportParameter("SampleInteval", Download.txtSampleInterval.Text)
         Dim ToNum As New Microsoft.Reporting.WinForms.ReportParameter("TotalNum", Download.txtTotalNum.Text)
         Dim LogDur As New Microsoft.Reporting.WinForms.ReportParameter("LogDur", Download.txtLoggerDuration.Text)
-        Dim LogCon As New Microsoft.Reporting.WinForms.ReportParameter("LogConfig", Download.txtLoggerDuration.Text)
+        Dim LogCon As New Microsoft.Reporting.WinForms.ReportParameter("LogConfig", Download.txtLoggerConfig.Text)
         Dim ModeRec As New Microsoft.Reporting.WinForms.ReportParameter("ModeRec", Download.txtModeOfRec.Text)
 
         Me.ReportViewer1.LocalReport.SetParameters(LoggerID)
@@ -161,7 +161,7 @@ Public Class Report
         Dim MaxTemp As New Microsoft.Reporting.WinForms.ReportParameter("MaxTemp", Download.txtCH1MaxTemp.Text)
         Dim MinTemp As New Microsoft.Reporting.WinForms.ReportParameter("MinTemp", Download.txtCH1MinTemp.Text)
         Dim FristMaxAlarmTime As New Microsoft.Reporting.WinForms.ReportParameter("FristMaxAlarmTime", Download.txt1stMaxAlarmT.Text)
-        Dim FristMinAlarmTime As New Microsoft.Reporting.WinForms.ReportParameter("FristMinAlarmTime", Download.txt1stMaxAlarmT.Text)
+        Dim FristMinAlarmTime As New Microsoft.Reporting.WinForms.ReportParameter("FristMinAlarmTime", Download.txt1stMinAlarmT.Text)
         Dim DurationAlarmTrigger As New Microsoft.Reporting.WinForms.ReportParameter("DurationAlarmTrigger", Download.txtDurationAlarm.Text)
         Dim DurationMaxAlarmTrigger As New Microsoft.Reporting.WinForms.ReportParameter("DurationMaxAlarmTrigger", Download.txtDurationMaxAlarm.Text)
         Dim DurationMinAlarmTrigger As New Microsoft.Reporting.WinForms.ReportParameter("DurationMinAlarmTrigger", Download.txtDurationMinAlarm.Text)

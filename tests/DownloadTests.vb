@@ -1,0 +1,124 @@
+Imports System.Reflection
+Imports SelmeZo
+
+''' <summary>The Download window's jobs: .dlog open and save, CSV save and the summary rules they rest on.</summary>
+Public Class DownloadTests
+    Inherits DownloadWindowTest
+
+    ''' <summary>Readings of the .dlog fixture, one a minute from 2026-12-15 08:00:00 at GMT+08:00.</summary>
+    Friend Shared ReadOnly Readings As Single() = {20, 25, 30, 31.5, 28, 12, 10, 9.5}
+
+    ''' <summary>Writes a .dlog as DataTable2Txt lays it out: high alarm 30, low alarm 10 unless given.</summary>
+    Friend Shared Function WriteDlog(Optional ByVal hi As Integer = 30, Optional ByVal lo As Integer = 10) As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "fixture" & Guid.NewGuid().ToString("N") & ".dlog")
+        Dim lines As New List(Of String) From {"Summary of Downloaded Data:", "2026-12-15 09:00:00    GMT+08:00",
+            "Sample" & vbTab & ";Origin GMT+08:00" & vbTab & ";Destination GMT+08:00" & vbTab & ";C" & vbTab & ";F" & vbTab & ";K"}
+        Dim start As New DateTime(2026, 12, 15, 8, 0, 0)
+        For i = 0 To Readings.Length - 1
+            Dim t = start.AddMinutes(i).ToString("yyyy-MM-dd HH:mm:ss")
+            lines.Add(String.Join(vbTab & ";", {CStr(i + 1), t, t, CStr(Readings(i)), CStr(Readings(i) * 1.8 + 32), CStr(Readings(i) + 273.15)}))
+        Next
+        lines.Add("End")
+        For Each v In {"SN000042", "1", "1", "64", "2", "ROOM-A", "0", "0", "0", "62000", "0", "1", "0", "0",
+                       "26", "12", "15", "8", "0", "0", "8", "0", "Cold room", "100", "0", "62", "3", CStr(hi), CStr(lo)}
+            lines.Add("@" & v)
+        Next
+        IO.File.WriteAllText(path, String.Join(vbLf, lines) & vbLf)
+        Return path
+    End Function
+
+    ''' <summary>Shows the Download window as the Data menu does, with the computer at GMT+08:00.</summary>
+    Friend Shared Function ShowDownload() As Download
+        Dim main = Forms.DataloggerMain
+        main.Show()
+        SysTimeZoneH = 8
+        SysTimeZoneM = 0
+        Dim d = Forms.Download
+        d.MdiParent = main
+        d.Show()
+        Return d
+    End Function
+
+    ''' <summary>Types a path into the next file dialog the program shows and presses its Open/Save button.</summary>
+    Friend Shared Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal path As String)
+        Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim box = CType(field("fileNameComboBox"), ComboBox)
+                                   If box IsNot Nothing AndAlso box.Visible Then
+                                       timer.Stop()
+                                       box.Text = path
+                                       CType(field("openSaveButton"), Button).PerformClick()
+                                   End If
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Friend Shared Function OpenDlog(ByVal path As String) As Download
+        Dim d = ShowDownload()
+        AnswerFileDialog(d.OpenFileDialog1, path)
+        d.btnOpen.PerformClick()
+        Return d
+    End Function
+
+    Private Shared Function TableText() As String
+        Return String.Join(vbLf, MainDataSet.DataTable1.Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
+    End Function
+
+    <Fact>
+    Sub DlogSavedReopensAsSameTableAndSummary()
+        Dim d = OpenDlog(WriteDlog())
+        Assert.Equal(Readings.Length, MainDataSet.DataTable1.Rows.Count)
+        Dim table = TableText()
+        Dim summary = {d.txtSTOri.Text, d.txtEDDes.Text, d.txtTotalNum.Text, d.txtCH1AverageTemp.Text, d.txtDurationAlarm.Text, d.txtLoggerIDShow.Text}
+        Dim saved = IO.Path.Combine(IO.Path.GetTempPath(), "saved" & Guid.NewGuid().ToString("N") & ".dlog")
+        AnswerFileDialog(d.SaveFileDialog1, saved)
+        d.btnSave.PerformClick()
+        Assert.Equal("Summary of Downloaded Data:", IO.File.ReadAllLines(saved)(0))
+
+        MainDataSet.DataTable1.Clear()
+        OpenDlog(saved)
+        Assert.Equal(table, TableText())
+        Assert.Equal(summary, {d.txtSTOri.Text, d.txtEDDes.Text, d.txtTotalNum.Text, d.txtCH1AverageTemp.Text, d.txtDurationAlarm.Text, d.txtLoggerIDShow.Text})
+    End Sub
+
+    <Fact>
+    Sub SaveCsvWritesTheTable()
+        Dim d = OpenDlog(WriteDlog())
+        Dim saved = IO.Path.Combine(IO.Path.GetTempPath(), "saved" & Guid.NewGuid().ToString("N") & ".csv")
+        d.tabDownload.SelectedIndex = 2
+        AnswerFileDialog(d.SaveFileDialog1, saved)
+        d.btnSaveCSV.PerformClick()
+        Dim lines = IO.File.ReadAllLines(saved)
+        Assert.Equal("Download time:," & d.txtSummaryOfDLdata.Text, lines(0))
+        Assert.Equal("Sample,Origin GMT+08:00,Destination GMT+08:00,C,F,K", lines(1).Replace(vbTab, ""))
+        Assert.Equal(Readings.Length + 2, lines.Length)
+        Assert.StartsWith("4,", lines(5))
+        Assert.EndsWith(",31.5,88.7,304.65", lines(5))
+    End Sub
+
+    <Theory>
+    <InlineData(30, 10, "2", "2", "00:02:00", "00:04:00")>
+    <InlineData(25, 25, "3", "5", "00:03:00", "00:08:00")>
+    <InlineData(40, 0, "-", "-", "--:--:--", "--:--:--")>
+    Sub SummaryCountsAlarmsAndTheirDurations(ByVal hi As Integer, ByVal lo As Integer, ByVal highCount As String, ByVal lowCount As String, ByVal highDuration As String, ByVal total As String)
+        Dim d = OpenDlog(WriteDlog(hi, lo))
+        Assert.Equal(highDuration, d.txtDurationMaxAlarm.Text)
+        Assert.Equal(total, d.txtDurationAlarm.Text)
+        Assert.Equal(highCount, d.txtSampleMaxAlarm.Text)
+        Assert.Equal(lowCount, d.txtSampleMinAlarm.Text)
+    End Sub
+End Class
+
+''' <summary>Tests of the Download window: afterwards the main window closes with it, and the computer's
+''' time zone goes back to what DataloggerMain reads.</summary>
+Public MustInherit Class DownloadWindowTest
+    Implements IDisposable
+
+    Overridable Sub Dispose() Implements IDisposable.Dispose
+        Dim offset = TimeZoneInfo.Local.BaseUtcOffset
+        SysTimeZoneH = offset.Hours
+        SysTimeZoneM = Math.Abs(offset.Minutes)
+        Forms.DataloggerMain.Close()
+    End Sub
+End Class

@@ -1,0 +1,35 @@
+Imports SelmeZo
+
+''' <summary>The Filter dialog on the Table tab: by sample number, destination time and temperature.</summary>
+Public Class FilterTests
+    Inherits DownloadWindowTest
+
+    <Theory>
+    <InlineData("sample", "3", "5", "3,4,5")>
+    <InlineData("time", "08:02:00", "08:04:00", "3,4,5")>
+    <InlineData("temperature", "25", "30", "2,3,5")>
+    Sub FilterShowsJustTheRowsInRange(ByVal kind As String, ByVal low As String, ByVal high As String, ByVal samples As String)
+        Dim d = DownloadTests.OpenDlog(DownloadTests.WriteDlog())
+        d.tabDownload.SelectedIndex = 2
+        ClickWhenShown(Of Global.SelmeZo.Filter)(
+            Function(f)
+                Select Case kind
+                    Case "sample"
+                        f.txtSampleF.Text = low
+                        f.txtSampleT.Text = high
+                    Case "time"
+                        f.rbDestinTime.Checked = True
+                        f.dtpDestinToTime.Value = Date.Parse("2026-12-15 " & high)
+                        f.dtpDestinFromTime.Value = Date.Parse("2026-12-15 " & low)
+                    Case "temperature"
+                        f.rbTempRange.Checked = True
+                        f.txtTempRangeL.Text = low
+                        f.txtTempRangeU.Text = high
+                End Select
+                Return f.btnSelect
+            End Function)
+        d.btnFilter.PerformClick()
+        Assert.Equal(samples, String.Join(",", d.dgvDownload.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value)))
+        Assert.Equal("Destination GMT+08:00", d.dgvDownload.Columns(2).HeaderText)
+    End Sub
+End Class

@@ -1,0 +1,71 @@
+Imports SelmeZo
+Imports Microsoft.Reporting.WinForms
+
+''' <summary>Preview on the Summary and Table tabs: the Report form with its parameters and rows.</summary>
+Public Class ReportTests
+    Inherits DownloadWindowTest
+
+    ''' <summary>The Report form loads the .rdlc files from Application.StartupPath, which under the
+    ''' test host is the host's folder: they are put there for each test and taken away after.</summary>
+    Private ReadOnly placed As New List(Of String)
+
+    Sub New()
+        For Each name In {"MainReport.rdlc", "Summary.rdlc"}
+            Dim target = IO.Path.Combine(Application.StartupPath, name)
+            If Not IO.File.Exists(target) Then
+                IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), target)
+                placed.Add(target)
+            End If
+        Next
+    End Sub
+
+    Overrides Sub Dispose()
+        placed.ForEach(AddressOf IO.File.Delete)
+        MyBase.Dispose()
+    End Sub
+
+    ''' <summary>Presses Preview on a tab and returns the report text the Report form shows, then closes it.</summary>
+    Private Shared Function Preview(ByVal d As Download, ByVal tab As Integer, ByRef parameters As Dictionary(Of String, String)) As String
+        d.tabDownload.SelectedIndex = tab
+        Dim text As String = Nothing, seen As Dictionary(Of String, String) = Nothing
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim r = Application.OpenForms.OfType(Of Global.SelmeZo.Report)().FirstOrDefault()
+                                   If r IsNot Nothing AndAlso r.Visible Then
+                                       timer.Stop()
+                                       seen = New Dictionary(Of String, String)(r.ReportViewer1.LocalReport.Parameters)
+                                       text = r.ReportViewer1.LocalReport.ToText()
+                                       r.Close()
+                                   End If
+                               End Sub
+        timer.Start()
+        d.btnPreview.PerformClick()
+        parameters = seen
+        Return text
+    End Function
+
+    <Fact>
+    Sub SummaryPreviewCarriesTheSummaryTab()
+        Dim d = DownloadTests.OpenDlog(DownloadTests.WriteDlog())
+        Dim p As Dictionary(Of String, String) = Nothing
+        Preview(d, 0, p)
+        Assert.Equal(24, p.Count)
+        Assert.Equal(d.txtLoggerConfig.Text, p("LogConfig"))
+        Assert.Equal(d.txtLoggerDuration.Text, p("LogDur"))
+        Assert.Equal(d.txt1stMinAlarmT.Text, p("FristMinAlarmTime"))
+        Assert.Equal(d.txt1stMaxAlarmT.Text, p("FristMaxAlarmTime"))
+        Assert.Equal("30  Enable", p("MaxAlarmPointStatus"))
+        Assert.Equal(d.txtSTDes.Text, p("STDes"))
+    End Sub
+
+    <Fact>
+    Sub TablePreviewListsTheRowsShown()
+        Dim d = DownloadTests.OpenDlog(DownloadTests.WriteDlog())
+        Dim p As Dictionary(Of String, String) = Nothing
+        Dim text = Preview(d, 2, p)
+        Assert.Equal(d.labTableTitle.Text & d.txtTableTitle.Text, p("Title"))
+        Assert.Equal("Destination GMT+08:00", p("Destin"))
+        Assert.Equal(DownloadTests.Readings.Length + 4, text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+        Assert.Equal("Destination GMT+08:00", MainDataSet.DataTable1.Columns(2).ColumnName)
+    End Sub
+End Class
