@@ -621,7 +621,6 @@ Partial Class Download
         Me.dgvDownload.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
         resources.ApplyResources(Me.dgvDownload, "dgvDownload")
         Me.dgvDownload.Name = "dgvDownload"
-        Me.dgvDownload.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.dgvDownload.RowTemplate.Height = 24
         Me.dgvDownload.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
         '

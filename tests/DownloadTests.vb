@@ -97,6 +97,46 @@ Public Class DownloadTests
         Assert.EndsWith(",31.5,88.7,304.65", lines(5))
     End Sub
 
+    <Fact>
+    Sub TableTabColoursAlarmRows()
+        Dim d = OpenDlog(WriteDlog())
+        d.tabDownload.SelectedIndex = 2
+        Dim colours = d.dgvDownload.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.DefaultCellStyle.BackColor.Name)
+        Assert.Equal({"0", "0", "Red", "Red", "0", "0", "Blue", "Blue"}, colours)
+    End Sub
+
+    <Theory>
+    <InlineData(8, 0, 1, 0, "2026-12-15 01:00:00")>
+    <InlineData(-3, 30, 0, 0, "2026-12-15 11:30:00")>
+    <InlineData(5, 30, 8, 0, "2026-12-15 10:30:00")>
+    <InlineData(0, 0, -5, 0, "2026-12-15 03:00:00")>
+    Sub DestinationTimeMovesFromLoggerZoneToComputerZone(ByVal loggerH As Integer, ByVal loggerM As Integer, ByVal sysH As Integer, ByVal sysM As Integer, ByVal destination As String)
+        DownloadSetting = New SettingData With {.iYear = 26, .iMon = 12, .iDay = 15, .iHour = 8, .iTimeZoneH = loggerH, .iTimeZoneM = loggerM}
+        SysTimeZoneH = sysH
+        SysTimeZoneM = sysM
+        Using d As New Download
+            d.GetDateTime()
+            Assert.Equal(New DateTime(2026, 12, 15, 8, 0, 0), d.OriginDT)
+            Assert.Equal(destination, d.DestinDT.ToString("yyyy-MM-dd HH:mm:ss"))
+        End Using
+    End Sub
+
+    ''' <summary>Readings are BCD tenths stored with the channel offset added: 0x0245 is 24.5, less the offset.</summary>
+    <Theory>
+    <InlineData(0, "24.5,40,0.5")>
+    <InlineData(40, "-15.5,0,-39.5")>
+    Sub PagesDecodeLessTheChannelOffset(ByVal offset As Integer, ByVal expected As String)
+        DownloadSetting.iChOffset1 = offset
+        Dim page(127) As Byte
+        page(3) = 3
+        page(4) = &H45 : page(5) = &H2 : page(6) = &H0 : page(7) = &H4 : page(8) = &H5 : page(9) = &H0
+        Dim full As Single() = Nothing, last As Single() = Nothing
+        ProcessPagedata(page, full)
+        ProcessLastPage(page, last)
+        Assert.Equal(expected, String.Join(",", full))
+        Assert.Equal(expected, String.Join(",", last))
+    End Sub
+
     <Theory>
     <InlineData(30, 10, "2", "2", "00:02:00", "00:04:00")>
     <InlineData(25, 25, "3", "5", "00:03:00", "00:08:00")>
