@@ -326,8 +326,9 @@ Public Class Download
         Else
             Dim PostLast As Integer
             ' The memory has wrapped. PostLast is the page PageAdr points at within the ring of
-            ' iPageNum pages. From that page only the first 62 minus LastPageData.Length values
-            ' are kept, so 10 values on the last page leave 52.
+            ' iPageNum pages. From that page only the last 62 minus LastPageData.Length values
+            ' are kept (the first ones are older than the kept range), so 10 values on the last
+            ' page leave 52.
             PostLast = GlobalVar.PageAdr Mod GlobalVar.DownloadSetting.iPageNum
             Dim PageAdrFile As UInt32
             Dim LpDataNumFile As Integer
@@ -351,7 +352,7 @@ Public Class Download
             Loop Until (Addressbyte.Length = 128)
             GlobalVar.ProcessPagedata(Addressbyte, Pagedata)
             For i = 0 To (Pagedata1.Length - 1)
-                Pagedata1(i) = Pagedata(i)
+                Pagedata1(i) = Pagedata(i + LastPageData.Length)
             Next i
             LinesOfData = Pagedata1.Length
             DataPerPage = 0

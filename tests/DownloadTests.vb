@@ -97,6 +97,74 @@ Public Class DownloadTests
         Assert.EndsWith(",31.5,88.7,304.65", lines(5))
     End Sub
 
+    ''' <summary>Connects to the stand-in, opens Data > Download and presses Download.</summary>
+    Private Shared Function DownloadFrom(ByVal link As LoggerLink) As Download
+        link.Connect()
+        SysTimeZoneH = 1
+        SysTimeZoneM = 0
+        Forms.DataloggerMain.MI3Strip2.PerformClick()
+        Dim d = Forms.Download
+        d.btnDownload.PerformClick()
+        Return d
+    End Function
+
+    <Fact>
+    Sub DownloadShowsReadingsInSummaryGraphAndTable()
+        Using link As New LoggerLink()
+            Dim d = DownloadFrom(link)
+            Assert.Empty(link.Messages)
+            Assert.Equal("141", d.txtTotalNum.Text)
+            Assert.Equal("2026-12-01 08:00:00     GMT+08:00", d.txtSTOri.Text)
+            Assert.Equal("2026-12-01 01:00:00     GMT+01:00", d.txtSTDes.Text)
+            Assert.Equal("2026-12-01 19:40:00     GMT+08:00", d.txtEDOri.Text)
+            Assert.Equal("2026-12-01 12:40:00     GMT+01:00", d.txtEDDes.Text)
+            Assert.Equal({"5min", "11:40:00", "Immediate Start", "End At", "8.6", "3.5"},
+                         {d.txtSampleInterval.Text, d.txtLoggerDuration.Text, d.txtLoggerConfig.Text, d.txtModeOfRec.Text, d.txtCH1MaxTemp.Text, d.txtCH1MinTemp.Text})
+            Assert.Equal("2026-12-01 06:50:00 GMT +01:00", d.txt1stMaxAlarmT.Text)
+            Assert.Equal({"1", "0", "00:05:00"}, {d.txtSampleMaxAlarm.Text, d.txtSampleMinAlarm.Text, d.txtDurationAlarm.Text})
+
+            Dim graph = d.Pesgo1.PeData
+            Assert.Equal(141, graph.Points)
+            Assert.Equal(8.6F, graph.Y(0, 70))
+            Assert.Equal(New DateTime(2026, 12, 1, 6, 50, 0).ToOADate(), graph.Xii(0, 70), 6)
+            Assert.Equal({8.0, 2.0}, {d.Pesgo1.PeAnnotation.Line.YAxis(0), d.Pesgo1.PeAnnotation.Line.YAxis(1)})
+
+            d.tabDownload.SelectedIndex = 2
+            Assert.Equal(141, d.dgvDownload.Rows.Count)
+            Assert.Equal({71L, 8.6F, 47.5F, 281.8F}, {d.dgvDownload.Rows(70).Cells(0).Value, d.dgvDownload.Rows(70).Cells(3).Value, d.dgvDownload.Rows(70).Cells(4).Value, d.dgvDownload.Rows(70).Cells(5).Value})
+            Assert.Equal(Drawing.Color.Red, d.dgvDownload.Rows(70).DefaultCellStyle.BackColor)
+        End Using
+    End Sub
+
+    ''' <summary>A data page as the logger holds it: header bytes, then each reading as BCD tenths, low byte first.</summary>
+    Private Shared Function DataPage(ByVal header As String, ByVal first As Integer, ByVal count As Integer) As String
+        Return header & String.Concat(Enumerable.Range(first, count).Select(Function(s) s.ToString("0000").Substring(2) & s.ToString("0000").Substring(0, 2)))
+    End Function
+
+    ''' <summary>
+    ''' Endless loop over a 4-page memory that has filled 6 pages and 10 readings: full page k sits on
+    ''' page 3 + k Mod 4, so the oldest kept readings are the last 52 of page 5. Each reading is its
+    ''' sample number in tenths, so every row must read its own sample number.
+    ''' </summary>
+    <Fact>
+    Sub DownloadOfWrappedEndlessLoopKeepsTheNewestReadings()
+        Dim lines = LoggerLink.Sample().Take(2).ToList()
+        LoggerLink.Patch(lines, 0, 10, "0400")
+        LoggerLink.Patch(lines, 1, 0, "01")
+        lines.Add(DataPage("0600000A", 373, 10))
+        For Each k In {4, 5, 2, 3}
+            lines.Add(DataPage("0000003E", k * 62 + 1, 62))
+        Next
+        Using link As New LoggerLink(lines)
+            Dim d = DownloadFrom(link)
+            Dim rows = MainDataSet.DataTable1.Rows.Cast(Of DataRow)()
+            Assert.Equal(Enumerable.Range(135, 248).Select(Function(s) CStr(s)), rows.Select(Function(r) CStr(r("Sample"))))
+            Assert.Equal(rows.Select(Function(r) CStr(r("Sample"))), rows.Select(Function(r) CStr(CInt(r("C") * 10))))
+            Assert.Equal(New DateTime(2026, 12, 1, 8, 0, 0).AddMinutes(134 * 5), rows.First()(1))
+            Assert.Equal({"248", "Endless Loop"}, {d.txtTotalNum.Text, d.txtModeOfRec.Text})
+        End Using
+    End Sub
+
     <Fact>
     Sub TableTabColoursAlarmRows()
         Dim d = OpenDlog(WriteDlog())
