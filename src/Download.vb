@@ -1863,7 +1863,7 @@ Public Class Download
             txtSummaryOfDLdata.Text = Format(GlobalVar.DLDateTime, "yyyy-MM-dd HH:mm:ss") & strTempTitle
             txtTableTitle.Text = txtSummaryOfDLdata.Text
 
-            strdata = rowofdata(2).Replace(CStr(vbCr), "")      ' The 3rd line is column's name, replace its character "vbCr"
+            strdata = rowofdata(2).Replace(CStr(vbCr), "").Replace(vbTab, "")      ' The 3rd line is column's name, replace its characters "vbCr" and the "vbTab" written before each ";"
             SplitString1 = strdata.Split(";")
 
             ' Column names 1 and 2 carry the time zones the file was saved with.

@@ -135,8 +135,8 @@ Public Class Filter
 
     Private Sub txtSampleT_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSampleT.TextChanged
         If Initialed = False Then Return
-        TextChkNum(txtSampleT.Text)
         If txtSampleT.Text.Length = 0 Then Return
+        TextChkNum(txtSampleT.Text)
         ' Zero and values above TotalPoint are rejected, and the box goes back to the loaded end
         ' point.
         If CInt(txtSampleT.Text) = 0 Then
@@ -158,8 +158,8 @@ Public Class Filter
 
     Private Sub txtSampleF_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSampleF.TextChanged
         If Initialed = False Then Return
-        TextChkNum(txtSampleF.Text)
         If txtSampleF.Text.Length = 0 Then Return
+        TextChkNum(txtSampleF.Text)
         ' Zero and values above TotalPoint are rejected, and the box goes back to the loaded start
         ' point.
         If CInt(txtSampleF.Text) = 0 Then

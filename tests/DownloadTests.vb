@@ -91,7 +91,7 @@ Public Class DownloadTests
         d.btnSaveCSV.PerformClick()
         Dim lines = IO.File.ReadAllLines(saved)
         Assert.Equal("Download time:," & d.txtSummaryOfDLdata.Text, lines(0))
-        Assert.Equal("Sample,Origin GMT+08:00,Destination GMT+08:00,C,F,K", lines(1).Replace(vbTab, ""))
+        Assert.Equal("Sample,Origin GMT+08:00,Destination GMT+08:00,C,F,K", lines(1))
         Assert.Equal(Readings.Length + 2, lines.Length)
         Assert.StartsWith("4,", lines(5))
         Assert.EndsWith(",31.5,88.7,304.65", lines(5))

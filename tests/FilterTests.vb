@@ -16,6 +16,7 @@ Public Class FilterTests
                 Select Case kind
                     Case "sample"
                         f.txtSampleF.Text = low
+                        f.txtSampleT.Text = ""
                         f.txtSampleT.Text = high
                     Case "time"
                         f.rbDestinTime.Checked = True
