@@ -10,7 +10,7 @@ Public Class DownloadTests
 
     ''' <summary>Writes a .dlog as DataTable2Txt lays it out: high alarm 30, low alarm 10 unless given.</summary>
     Friend Shared Function WriteDlog(Optional ByVal hi As Integer = 30, Optional ByVal lo As Integer = 10) As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "fixture" & Guid.NewGuid().ToString("N") & ".dlog")
+        Dim path = TempFile(".dlog")
         Dim lines As New List(Of String) From {"Summary of Downloaded Data:", "2026-12-15 09:00:00    GMT+08:00",
             "Sample" & vbTab & ";Origin GMT+08:00" & vbTab & ";Destination GMT+08:00" & vbTab & ";C" & vbTab & ";F" & vbTab & ";K"}
         Dim start As New DateTime(2026, 12, 15, 8, 0, 0)
@@ -71,7 +71,7 @@ Public Class DownloadTests
         Assert.Equal(Readings.Length, MainDataSet.DataTable1.Rows.Count)
         Dim table = TableText()
         Dim summary = {d.txtSTOri.Text, d.txtEDDes.Text, d.txtTotalNum.Text, d.txtCH1AverageTemp.Text, d.txtDurationAlarm.Text, d.txtLoggerIDShow.Text}
-        Dim saved = IO.Path.Combine(IO.Path.GetTempPath(), "saved" & Guid.NewGuid().ToString("N") & ".dlog")
+        Dim saved = TempFile(".dlog")
         AnswerFileDialog(d.SaveFileDialog1, saved)
         d.btnSave.PerformClick()
         Assert.Equal("Summary of Downloaded Data:", IO.File.ReadAllLines(saved)(0))
@@ -85,7 +85,7 @@ Public Class DownloadTests
     <Fact>
     Sub SaveCsvWritesTheTable()
         Dim d = OpenDlog(WriteDlog())
-        Dim saved = IO.Path.Combine(IO.Path.GetTempPath(), "saved" & Guid.NewGuid().ToString("N") & ".csv")
+        Dim saved = TempFile(".csv")
         d.tabDownload.SelectedIndex = 2
         AnswerFileDialog(d.SaveFileDialog1, saved)
         d.btnSaveCSV.PerformClick()
@@ -223,7 +223,17 @@ End Class
 Public MustInherit Class DownloadWindowTest
     Implements IDisposable
 
+    Shared ReadOnly files As New List(Of String)
+
+    ''' <summary>A new file name in the temporary folder, deleted after the test.</summary>
+    Friend Shared Function TempFile(ByVal extension As String) As String
+        files.Add(IO.Path.Combine(IO.Path.GetTempPath(), "selmezo-" & Guid.NewGuid().ToString("N") & extension))
+        Return files.Last()
+    End Function
+
     Overridable Sub Dispose() Implements IDisposable.Dispose
+        files.ForEach(AddressOf IO.File.Delete)
+        files.Clear()
         Dim offset = TimeZoneInfo.Local.BaseUtcOffset
         SysTimeZoneH = offset.Hours
         SysTimeZoneM = Math.Abs(offset.Minutes)
