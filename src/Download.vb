@@ -180,6 +180,7 @@ Public Class Download
         ' DaylightCHK changes GlobalVar.DownloadDateTime in place.
         DaylightCHK(GlobalVar.DownloadDateTime)
         FilterEvent = 0                      'After Re-Download, "filter" clear to none filter status
+        FilterEnable = False
         ' DownloadFlag is cleared here so that DownloadTabShow takes DLDateTime from this
         ' download. It is set again only when the download completes.
         GlobalVar.DownloadFlag = False
@@ -325,8 +326,9 @@ Public Class Download
         Else
             Dim PostLast As Integer
             ' The memory has wrapped. PostLast is the page PageAdr points at within the ring of
-            ' iPageNum pages. From that page only the first 62 minus LastPageData.Length values
-            ' are kept, so 10 values on the last page leave 52.
+            ' iPageNum pages. From that page only the last 62 minus LastPageData.Length values
+            ' are kept (the first ones are older than the kept range), so 10 values on the last
+            ' page leave 52.
             PostLast = GlobalVar.PageAdr Mod GlobalVar.DownloadSetting.iPageNum
             Dim PageAdrFile As UInt32
             Dim LpDataNumFile As Integer
@@ -350,7 +352,7 @@ Public Class Download
             Loop Until (Addressbyte.Length = 128)
             GlobalVar.ProcessPagedata(Addressbyte, Pagedata)
             For i = 0 To (Pagedata1.Length - 1)
-                Pagedata1(i) = Pagedata(i)
+                Pagedata1(i) = Pagedata(i + LastPageData.Length)
             Next i
             LinesOfData = Pagedata1.Length
             DataPerPage = 0
@@ -737,6 +739,7 @@ Public Class Download
         ' at the limit counts once, as a low alarm. With limit 5, a value of 5.0 is low and 5.1 is
         ' high.
         SpeaialAlarmCase = False
+        AlarmMax = 0 : AlarmMin = 0                                     'counts of this data only, not of an earlier download or file
         If chkbCH1MaxAlarm.Checked And chkbCH1MinAlarm.Checked Then
             If GlobalVar.DownloadSetting.iChHiAldata1 = GlobalVar.DownloadSetting.iChLoAldata1 Then
                 SpeaialAlarmCase = True
@@ -1354,8 +1357,10 @@ Public Class Download
                 End If
                 If GlobalVar.CSVOpen Then
                     TmpTable = GlobalVar.MainDataSet.CSVTable.Select(strSelect, strColumnSample)
+                    If FilterEvent = 2 Then GlobalVar.MainDataSet.CSVTable.Columns(2).ColumnName = strOldDestin
                 Else
                     TmpTable = GlobalVar.MainDataSet.DataTable1.Select(strSelect, strColumnSample)
+                    If FilterEvent = 2 Then GlobalVar.MainDataSet.DataTable1.Columns(2).ColumnName = strOldDestin
                 End If
                 i = 0
                 j = 0
@@ -1553,7 +1558,7 @@ Public Class Download
             '#############################################################
             'check if original time matched with shift time.
             ChangeDestinDT = Nothing
-            Dim strTmpDestin As String = ""
+            Dim strTmpDestin As String = If(GlobalVar.SysTimeZoneH > 0, "+", "")
             If GlobalVar.TotalPoint > GlobalVar.RealPoint Then
                 OriginDT = GlobalVar.MainDataSet.DataTable1.Rows(0)(1)
                 DestinDT = OriginDT
@@ -1844,9 +1849,8 @@ Public Class Download
             CategoryityPoint = 0
             strLoggerStamp = Nothing
 
-            ' Splitting on LF leaves the CR of each line end, so the last character is dropped
-            ' before comparing.
-            strdata = rowofdata(0).ToString : strdata = strdata.Remove(strdata.Length - 1) 'The last character is a line break, so remove it 
+            ' Splitting on LF leaves the CR of a CRLF line end, so it is taken off before comparing.
+            strdata = rowofdata(0).Replace(CStr(vbCr), "")
             If strdata <> labSumOfDLdata.Text Then              'labSumOfDLdata = "Summary of Downloaded Data:"
                 MsgBox("File format error")
                 Return False
@@ -1859,7 +1863,7 @@ Public Class Download
             txtSummaryOfDLdata.Text = Format(GlobalVar.DLDateTime, "yyyy-MM-dd HH:mm:ss") & strTempTitle
             txtTableTitle.Text = txtSummaryOfDLdata.Text
 
-            strdata = rowofdata(2).Replace(CStr(vbCr), "")      ' The 3rd line is column's name, replace its character "vbCr"
+            strdata = rowofdata(2).Replace(CStr(vbCr), "").Replace(vbTab, "")      ' The 3rd line is column's name, replace its characters "vbCr" and the "vbTab" written before each ";"
             SplitString1 = strdata.Split(";")
 
             ' Column names 1 and 2 carry the time zones the file was saved with.
