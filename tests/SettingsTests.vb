@@ -1,0 +1,114 @@
+Imports G = SelmeZo.GlobalVar
+
+''' <summary>Settings job against the logger stand-in, and the page 1 encoding it rests on.</summary>
+Public Class SettingsTests
+
+    Private Shared Sub FreshPages()
+        G.SetOutSetting.bData_Page0 = New Byte(127) {}
+        G.SetOutSetting.bData_Page1 = New Byte(127) {}
+    End Sub
+
+    <Theory>
+    <InlineData(8, 0, &H8)>
+    <InlineData(5, 45, &H35)>
+    <InlineData(-5, 0, &H85)>
+    <InlineData(-3, 30, &HA3)>
+    Sub TimeZoneByteCarriesSignHoursAndQuarters(ByVal hours As Integer, ByVal minutes As Integer, ByVal stored As Integer)
+        FreshPages()
+        G.SetOutSetting.iTimeZoneH = hours
+        G.SetOutSetting.iTimeZoneM = minutes
+        G.SetDateTime()
+        Assert.Equal(stored, CInt(G.SetOutSetting.bData_Page1(46)))
+        G.GetInSetting.bData_Page1 = G.SetOutSetting.bData_Page1
+        G.GetDateTime()
+        Assert.Equal(hours, G.GetInSetting.iTimeZoneH)
+        Assert.Equal(minutes, G.GetInSetting.iTimeZoneM)
+    End Sub
+
+    <Fact>
+    Sub DateAndTimeAreStoredAsBcdSecondFirst()
+        FreshPages()
+        With G.SetOutSetting
+            .iYear = 26 : .iMon = 12 : .iDay = 15 : .iHour = 21 : .iMin = 7 : .iSec = 59
+        End With
+        G.SetDateTime()
+        Assert.Equal(New Byte() {&H59, &H7, &H21, &H15, &H12, &H26}, G.SetOutSetting.bData_Page1.Skip(40).Take(6).ToArray())
+        G.GetInSetting.bData_Page1 = G.SetOutSetting.bData_Page1
+        G.GetDateTime()
+        Assert.Equal({26, 12, 15, 21, 7, 59}, {G.GetInSetting.iYear, G.GetInSetting.iMon, G.GetInSetting.iDay, G.GetInSetting.iHour, G.GetInSetting.iMin, G.GetInSetting.iSec})
+    End Sub
+
+    <Theory>
+    <InlineData(30, 0, &H30, &H0, &H0)>
+    <InlineData(0, 120, &H0, &H20, &H1)>
+    Sub IntervalIsBcdSecondsAndMinutesLowByteFirst(ByVal sec As Integer, ByVal min As Integer, ByVal b8 As Integer, ByVal b9 As Integer, ByVal b10 As Integer)
+        FreshPages()
+        G.SetOutSetting.iIntervalSec = sec
+        G.SetOutSetting.iIntervalMin = min
+        G.SetInterval()
+        Assert.Equal({b8, b9, b10}, G.SetOutSetting.bData_Page1.Skip(8).Take(3).Select(Function(b) CInt(b)).ToArray())
+        G.GetInSetting.bData_Page1 = G.SetOutSetting.bData_Page1
+        G.GetInterval()
+        Assert.Equal(sec, G.GetInSetting.iIntervalSec)
+        Assert.Equal(min, G.GetInSetting.iIntervalMin)
+    End Sub
+
+    <Theory>
+    <InlineData(1, 16)>
+    <InlineData(2, 24)>
+    <InlineData(3, 32)>
+    Sub AlarmLimitsAreStoredWithTheChannelOffsetAdded(ByVal channel As Integer, ByVal block As Integer)
+        FreshPages()
+        G.SetOutSetting.iChOffset1 = 40 : G.SetOutSetting.iChOffset2 = 40 : G.SetOutSetting.iChOffset3 = 40
+        G.SetOutSetting.bChAlStatus1 = 3 : G.SetOutSetting.bChAlStatus2 = 3 : G.SetOutSetting.bChAlStatus3 = 3
+        G.SetOutSetting.iChHiAldata1 = 70 : G.SetOutSetting.iChHiAldata2 = 70 : G.SetOutSetting.iChHiAldata3 = 70
+        G.SetOutSetting.iChLoAldata1 = -20 : G.SetOutSetting.iChLoAldata2 = -20 : G.SetOutSetting.iChLoAldata3 = -20
+        G.SetChAlarm(channel)
+        ' 70 + 40 = 110 and -20 + 40 = 20, four BCD digits each, low byte first.
+        Assert.Equal(New Byte() {3, &H10, &H1, &H20, &H0}, G.SetOutSetting.bData_Page1.Skip(block).Take(5).ToArray())
+
+        ' Page 0 holds the offset at the same place in the channel's block (BCD 0040).
+        G.GetInSetting.bData_Page0 = New Byte(127) {}
+        G.GetInSetting.bData_Page0(block + 3) = &H40
+        G.GetInSetting.bData_Page1 = G.SetOutSetting.bData_Page1
+        G.GetChInf(channel)
+        Dim got = G.GetInSetting
+        Dim hiLo = {({got.iChHiAldata1, got.iChLoAldata1, got.bChAlStatus1}), ({got.iChHiAldata2, got.iChLoAldata2, got.bChAlStatus2}), ({got.iChHiAldata3, got.iChLoAldata3, got.bChAlStatus3})}(channel - 1)
+        Assert.Equal({70, -20, 3}, hiLo)
+    End Sub
+
+    <Fact>
+    Sub DelayHoursAreBinaryAfterRawMinutesAndSeconds()
+        FreshPages()
+        G.SetOutSetting.sDelayHour = 300
+        G.SetOutSetting.bDelayMinute = 5
+        G.SetOutSetting.bDelaySecond = 7
+        G.SetDelayTime()
+        Assert.Equal(New Byte() {7, 5, &H2C, &H1}, G.SetOutSetting.bData_Page1.Skip(76).Take(4).ToArray())
+        G.GetInSetting.bData_Page1 = G.SetOutSetting.bData_Page1
+        G.GetDelayTime()
+        Assert.Equal(300S, G.GetInSetting.sDelayHour)
+        Assert.Equal(5, CInt(G.GetInSetting.bDelayMinute))
+        Assert.Equal(7, CInt(G.GetInSetting.bDelaySecond))
+    End Sub
+
+    <Theory>
+    <InlineData("-20", True)>
+    <InlineData("158", True)>
+    <InlineData("", False)>
+    Sub AlarmTextTakesDigitsWithALeadingMinus(ByVal text As String, ByVal ok As Boolean)
+        Using s As New Global.SelmeZo.Settings
+            Assert.Equal(ok, s.AlarmTextNumCheck(text))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("Logger_01", "Logger_01")>
+    <InlineData("", Nothing)>
+    Sub NameCheckKeepsAllowedText(ByVal text As String, ByVal kept As String)
+        Using s As New Global.SelmeZo.Settings
+            Assert.True(s.TextErrorChk(text))
+            Assert.Equal(kept, text)
+        End Using
+    End Sub
+End Class
