@@ -241,9 +241,9 @@ NoWarning:
         SetLoggerID()
         SetOutSetting.strChannelName_1 = nothing
         SetChName(1)
-        txtCh02Name.Text = nothing
+        SetOutSetting.strChannelName_2 = nothing
         SetChName(2)
-        txtCh03Name.Text = nothing
+        SetOutSetting.strChannelName_3 = nothing
         SetChName(3)
         strLoggerPwd = "11111111"
         SetPwd()
@@ -610,7 +610,7 @@ PassData:
         Dim S As Integer = 0
         Dim bChk As Boolean = False
         If text.Length = 0 Then
-            text = nothing
+            text = ""
             Return True
         End If
         For I = 1 To text.Length

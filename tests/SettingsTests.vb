@@ -8,6 +8,99 @@ Public Class SettingsTests
         G.SetOutSetting.bData_Page1 = New Byte(127) {}
     End Sub
 
+    ''' <summary>The sample with manual start and no delay: Save and Restore then write without asking first.</summary>
+    Private Shared Function ManualStartMemory() As List(Of String)
+        Dim memory = LoggerLink.Sample()
+        LoggerLink.Patch(memory, 1, 1, "02")
+        Return memory
+    End Function
+
+    <Fact>
+    Sub SaveWritesPagesThatRetrieveThenShows()
+        Using link As New LoggerLink(ManualStartMemory())
+            link.Connect()
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                                          s.txtLoggerID.Text = "Freezer_2"
+                                                          s.txtCh01Name.Text = "Probe_A"
+                                                          s.cbTempUnit.SelectedIndex = 1
+                                                          s.cbSampleInterval.SelectedIndex = 4
+                                                          s.cbModeRec.SelectedIndex = 1
+                                                          s.txtCh1Max.Text = "100"
+                                                          s.txtCh1Min.Text = "14"
+                                                          s.chkbCh1Max.Checked = True
+                                                          s.chkbCh1Min.Checked = False
+                                                          Return s.btnSave
+                                                      End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Contains(link.Log, Function(l) l.StartsWith("20-"))
+            Assert.Contains(link.Log, Function(l) l.StartsWith("23-"))
+
+            Dim r = Forms.Retrieve
+            ClickAfterLoad(r, Function(f) f.btnClose)
+            Forms.DataloggerMain.MI2Strip2.PerformClick()
+            Assert.Empty(link.Messages)
+            Assert.Equal("Freezer_2", r.txtLoggerIDShow.Text.TrimEnd(ChrW(0)))
+            Assert.Equal("Probe_A", r.txtCh01Name.Text.TrimEnd(ChrW(0)))
+            Assert.Equal("F", r.txtTempUnit.Text)
+            Assert.Equal("15s", r.txtSampleInterval.Text)
+            Assert.Equal("Manual Start", r.txtLogCon.Text)
+            Assert.Equal("Endless Loop", r.txtModeRec.Text)
+            Assert.True(r.chkbCH1High.Checked)
+            Assert.Equal("100", r.chkbCH1High.Text)
+            Assert.False(r.chkbCH1Low.Checked)
+            Assert.Equal("14", r.chkbCH1Low.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub RestoreWritesTheFactorySettings()
+        Dim memory = ManualStartMemory()
+        LoggerLink.Patch(memory, 0, 19, "4000")                              ' channel 1 offset 40
+        LoggerLink.Patch(memory, 1, 96, "50726F62655F4200")                  ' channel 2 name "Probe_B"
+        Using link As New LoggerLink(memory)
+            link.Connect()
+            ClickAfterLoad(Forms.Settings, Function(s) s.btnRestore)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Empty(link.Messages)
+
+            Assert.Equal(0, G.GetDeviceSetting())
+            Dim got = G.GetInSetting
+            Assert.Equal("11111111", got.strLoggerID.TrimEnd(ChrW(0)))
+            Assert.Equal("11111111", G.strLoggerPwd)
+            Assert.Null(got.strChannelName_1)
+            Assert.Null(got.strChannelName_2)
+            Assert.Equal({0, 2, 0, 0}, {CInt(got.bTemperatureUnit), got.bLoggingConfig, got.bModeOfRec, got.bChAlStatus1})
+            Assert.Equal({1, 0}, {got.iIntervalSec, got.iIntervalMin})
+            Assert.Equal({70, -20}, {got.iChHiAldata1, got.iChLoAldata1})
+            Assert.Equal(0L, got.lTm)
+            Assert.Equal(Now.Year Mod 100, got.iYear)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub CheckShowsTheRealTimeReadingInTheLoggersUnitWithTheTime()
+        Dim memory = LoggerLink.Sample()
+        LoggerLink.Patch(memory, 1, 7, "01")                                 ' unit F
+        Using link As New LoggerLink(memory)
+            link.Connect()
+            Dim reading As String = Nothing, stamp As String = Nothing
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                                          s.tabSetting.SelectedIndex = 2
+                                                          s.btnCheck.PerformClick()
+                                                          reading = s.Label9.Text
+                                                          stamp = s.Label10.Text
+                                                          Return s.btnClose
+                                                      End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Empty(link.Messages)
+            ' The newest reading, 4.7 C (BCD 0x0047, the 17th on page 2), shown in F.
+            Assert.Equal("40.5 F", reading)
+            Assert.StartsWith(Format(Now, "yyyy-MM-dd"), stamp)
+            Assert.EndsWith(Format(Math.Abs(Global.SelmeZo.SysTimeZoneH), "00") & ":" & Format(Global.SelmeZo.SysTimeZoneM, "00"), stamp)
+            Assert.Contains(link.Log, Function(l) l.StartsWith("3A-"))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(8, 0, &H8)>
     <InlineData(5, 45, &H35)>
@@ -104,7 +197,7 @@ Public Class SettingsTests
 
     <Theory>
     <InlineData("Logger_01", "Logger_01")>
-    <InlineData("", Nothing)>
+    <InlineData("", "")>
     Sub NameCheckKeepsAllowedText(ByVal text As String, ByVal kept As String)
         Using s As New Global.SelmeZo.Settings
             Assert.True(s.TextErrorChk(text))
