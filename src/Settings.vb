@@ -869,11 +869,11 @@ PassData:
         labCh03Name.Enabled = False
         txtCh03Name.Enabled = False
         txtCh03Name.Text = nothing
-        If SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
+        If SetOutSetting.bProductMode = 1 Or SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
             labCh02Name.Enabled = True
             txtCh02Name.Enabled = True
             txtCh02Name.Text = SetOutSetting.strChannelName_2
-            If SetOutSetting.bProductMode = 1 Then
+            If SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
                 labCh03Name.Enabled = True
                 txtCh03Name.Enabled = True
                 txtCh03Name.Text = SetOutSetting.strChannelName_3

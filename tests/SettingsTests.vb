@@ -102,6 +102,26 @@ Public Class SettingsTests
     End Sub
 
     <Theory>
+    <InlineData(1, "Probe_B", "")>
+    <InlineData(2, "Probe_B", "Probe_C")>
+    Sub SettingsShowTheChannelNamesTheProductModeHas(ByVal mode As Integer, ByVal ch2 As String, ByVal ch3 As String)
+        Dim memory = LoggerLink.Sample()
+        LoggerLink.Patch(memory, 0, 8, mode.ToString("X2"))
+        LoggerLink.Patch(memory, 1, 96, "50726F62655F4200")                  ' "Probe_B"
+        LoggerLink.Patch(memory, 1, 112, "50726F62655F4300")                 ' "Probe_C"
+        Using link As New LoggerLink(memory)
+            link.Connect()
+            Dim shown As String() = Nothing
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                               shown = {s.txtCh02Name.Text, s.txtCh03Name.Text}
+                                               Return s.btnClose
+                                           End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Equal({ch2, ch3}, shown)
+        End Using
+    End Sub
+
+    <Theory>
     <InlineData(8, 0, &H8)>
     <InlineData(5, 45, &H35)>
     <InlineData(-5, 0, &H85)>
