@@ -102,6 +102,27 @@ Public Class SettingsTests
     End Sub
 
     <Theory>
+    <InlineData("-30", "2", "10", "Max alarm value out of range")>
+    <InlineData("8", "71", "10", "Min alarm value out of range")>
+    <InlineData("2", "8", "10", "Max alarm value can not less than Min alarm value")>
+    <InlineData("8", "2", "0", "Sample of number value is invalid")>
+    Sub SaveRefusesWrongAlarmsAndSampleCountsWithTheCodesMessage(ByVal high As String, ByVal low As String, ByVal samples As String, ByVal message As String)
+        Using link As New LoggerLink(ManualStartMemory())
+            link.Connect()
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                               s.txtCh1Max.Text = high
+                                               s.txtCh1Min.Text = low
+                                               s.txtSampleLog.Text = samples
+                                               s.btnSave.PerformClick()
+                                               Return s.btnClose
+                                           End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Equal(message, link.Messages.First())
+            Assert.DoesNotContain(link.Log, Function(l) l.StartsWith("23-"))
+        End Using
+    End Sub
+
+    <Theory>
     <InlineData(1, "Probe_B", "")>
     <InlineData(2, "Probe_B", "Probe_C")>
     Sub SettingsShowTheChannelNamesTheProductModeHas(ByVal mode As Integer, ByVal ch2 As String, ByVal ch3 As String)
