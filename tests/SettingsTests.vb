@@ -20,17 +20,17 @@ Public Class SettingsTests
         Using link As New LoggerLink(ManualStartMemory())
             link.Connect()
             ClickAfterLoad(Forms.Settings, Function(s)
-                                                          s.txtLoggerID.Text = "Freezer_2"
-                                                          s.txtCh01Name.Text = "Probe_A"
-                                                          s.cbTempUnit.SelectedIndex = 1
-                                                          s.cbSampleInterval.SelectedIndex = 4
-                                                          s.cbModeRec.SelectedIndex = 1
-                                                          s.txtCh1Max.Text = "100"
-                                                          s.txtCh1Min.Text = "14"
-                                                          s.chkbCh1Max.Checked = True
-                                                          s.chkbCh1Min.Checked = False
-                                                          Return s.btnSave
-                                                      End Function)
+                                               s.txtLoggerID.Text = "Freezer_2"
+                                               s.txtCh01Name.Text = "Probe_A"
+                                               s.cbTempUnit.SelectedIndex = 1
+                                               s.cbSampleInterval.SelectedIndex = 4
+                                               s.cbModeRec.SelectedIndex = 1
+                                               s.txtCh1Max.Text = "100"
+                                               s.txtCh1Min.Text = "14"
+                                               s.chkbCh1Max.Checked = True
+                                               s.chkbCh1Min.Checked = False
+                                               Return s.btnSave
+                                           End Function)
             Forms.DataloggerMain.MI3Strip1.PerformClick()
             Assert.Contains(link.Log, Function(l) l.StartsWith("20-"))
             Assert.Contains(link.Log, Function(l) l.StartsWith("23-"))
@@ -78,25 +78,26 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Sub CheckShowsTheRealTimeReadingInTheLoggersUnitWithTheTime()
+    Sub SettingsShowTheLoggerAndCheckShowsTheRealTimeReadingInItsUnit()
         Dim memory = LoggerLink.Sample()
         LoggerLink.Patch(memory, 1, 7, "01")                                 ' unit F
-        Using link As New LoggerLink(memory)
+        Using link As New LoggerLink(memory, 1)
             link.Connect()
-            Dim reading As String = Nothing, stamp As String = Nothing
+            Dim shown As String() = Nothing
             ClickAfterLoad(Forms.Settings, Function(s)
-                                                          s.tabSetting.SelectedIndex = 2
-                                                          s.btnCheck.PerformClick()
-                                                          reading = s.Label9.Text
-                                                          stamp = s.Label10.Text
-                                                          Return s.btnClose
-                                                      End Function)
+                                               s.tabSetting.SelectedIndex = 2
+                                               s.btnCheck.PerformClick()
+                                               shown = {s.txtLoggerID.Text, s.cbTempUnit.Text, s.cbSampleInterval.Text, s.cbModeRec.Text,
+                                                        s.txtSampleLog.Text, s.txtCh1Max.Text, s.labBatteryStatus.Text, s.Label9.Text, s.Label10.Text}
+                                               Return s.btnClose
+                                           End Function)
             Forms.DataloggerMain.MI3Strip1.PerformClick()
             Assert.Empty(link.Messages)
-            ' The newest reading, 4.7 C (BCD 0x0047, the 17th on page 2), shown in F.
-            Assert.Equal("40.5 F", reading)
-            Assert.StartsWith(Format(Now, "yyyy-MM-dd"), stamp)
-            Assert.EndsWith(Format(Math.Abs(Global.SelmeZo.SysTimeZoneH), "00") & ":" & Format(Global.SelmeZo.SysTimeZoneM, "00"), stamp)
+            Assert.Equal({"ColdStore_Bay_07", "F", "5min", "End At", "10000", "8", "Enough"}, shown.Take(7))
+            ' The newest reading, 4.7 C (BCD 0x0047, the 17th on page 2), shown in F, with the time.
+            Assert.Equal("40.5 F", shown(7))
+            Assert.StartsWith(Format(Now, "yyyy-MM-dd"), shown(8))
+            Assert.EndsWith(Format(Math.Abs(Global.SelmeZo.SysTimeZoneH), "00") & ":" & Format(Global.SelmeZo.SysTimeZoneM, "00"), shown(8))
             Assert.Contains(link.Log, Function(l) l.StartsWith("3A-"))
         End Using
     End Sub
