@@ -25,6 +25,8 @@ Public Class SettingsTests
                                                s.cbTempUnit.SelectedIndex = 1
                                                s.cbSampleInterval.SelectedIndex = 4
                                                s.cbModeRec.SelectedIndex = 1
+                                               s.cbLogCon.SelectedIndex = 1
+                                               s.dtpDelayTime.Value = Now.AddMinutes(10)
                                                s.txtCh1Max.Text = "100"
                                                s.txtCh1Min.Text = "14"
                                                s.chkbCh1Max.Checked = True
@@ -43,7 +45,8 @@ Public Class SettingsTests
             Assert.Equal("Probe_A", r.txtCh01Name.Text.TrimEnd(ChrW(0)))
             Assert.Equal("F", r.txtTempUnit.Text)
             Assert.Equal("15s", r.txtSampleInterval.Text)
-            Assert.Equal("Manual Start", r.txtLogCon.Text)
+            Assert.Equal("Delay Start", r.txtLogCon.Text)
+            Assert.Matches("^00:(09|10|11):\d\d$", r.txtDelay.Text)
             Assert.Equal("Endless Loop", r.txtModeRec.Text)
             Assert.True(r.chkbCH1High.Checked)
             Assert.Equal("100", r.chkbCH1High.Text)
