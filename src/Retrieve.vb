@@ -94,9 +94,9 @@ Public Class Retrieve
             labDelay.Enabled = True
             txtDelay.Enabled = True
 
-            ' The parts are joined as text and converted to a Date, and only the time of day is
-            ' used for display.
-            Dim delay As DateTime = RetrieveSetting.sDelayHour & ":" & RetrieveSetting.bDelayMinute & ":" & RetrieveSetting.bDelaySecond
+            ' The parts are added to a Date, and only the time of day is used for display. Settings
+            ' stores 60 seconds when it saves on a minute's second 0, which shows as the next minute.
+            Dim delay As DateTime = Date.MinValue.AddHours(RetrieveSetting.sDelayHour).AddMinutes(RetrieveSetting.bDelayMinute).AddSeconds(RetrieveSetting.bDelaySecond)
             ' An all-zero delay shows dashes, the same as when delay start is not used.
             If (RetrieveSetting.sDelayHour = 0 And RetrieveSetting.bDelayMinute = 0 And RetrieveSetting.bDelaySecond = 0) Then
                 txtDelay.Text = "--:--:--"
