@@ -241,9 +241,9 @@ NoWarning:
         SetLoggerID()
         SetOutSetting.strChannelName_1 = nothing
         SetChName(1)
-        txtCh02Name.Text = nothing
+        SetOutSetting.strChannelName_2 = nothing
         SetChName(2)
-        txtCh03Name.Text = nothing
+        SetOutSetting.strChannelName_3 = nothing
         SetChName(3)
         strLoggerPwd = "11111111"
         SetPwd()
@@ -610,7 +610,7 @@ PassData:
         Dim S As Integer = 0
         Dim bChk As Boolean = False
         If text.Length = 0 Then
-            text = nothing
+            text = ""
             Return True
         End If
         For I = 1 To text.Length
@@ -869,11 +869,11 @@ PassData:
         labCh03Name.Enabled = False
         txtCh03Name.Enabled = False
         txtCh03Name.Text = nothing
-        If SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
+        If SetOutSetting.bProductMode = 1 Or SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
             labCh02Name.Enabled = True
             txtCh02Name.Enabled = True
             txtCh02Name.Text = SetOutSetting.strChannelName_2
-            If SetOutSetting.bProductMode = 1 Then
+            If SetOutSetting.bProductMode = 2 Or SetOutSetting.bProductMode = 3 Then
                 labCh03Name.Enabled = True
                 txtCh03Name.Enabled = True
                 txtCh03Name.Text = SetOutSetting.strChannelName_3
