@@ -303,6 +303,7 @@ NoWarning:
 PassData:
         blinit = False
         DownloadFlag = False
+        EnableDownload = True
         Me.Close()
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
@@ -558,6 +559,7 @@ NoWarning:
 PassData:
         blinit = False
         DownloadFlag = False
+        EnableDownload = True
         Me.Close()
     End Sub
     Function AlarmTextNumCheck(ByRef text As String) As Boolean

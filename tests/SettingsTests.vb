@@ -56,6 +56,20 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Sub AskingToDownloadFirstOpensTheDownloadWindowInsteadOfSaving()
+        Using link As New LoggerLink()
+            link.Connect()
+            ClickAfterLoad(Forms.Settings, Function(s) s.btnSave)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Equal("Please download the recorded data before saving new settings.", link.Messages.Last())
+            Assert.DoesNotContain(link.Log, Function(l) l.StartsWith("20-"))
+            Assert.True(Forms.Download.Visible)
+            Assert.Same(Forms.DataloggerMain, Forms.Download.MdiParent)
+            Forms.Download.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Sub RestoreWritesTheFactorySettings()
         Dim memory = ManualStartMemory()
         LoggerLink.Patch(memory, 0, 19, "4000")                              ' channel 1 offset 40
