@@ -42,6 +42,8 @@ Public Class DownloadTests
     ''' <summary>Types a path into the next file dialog the program shows and presses its Open/Save button.</summary>
     Friend Shared Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal path As String)
         Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+        ' Mono opens the last folder used or the Desktop, and warns in a message box if it is gone.
+        dialog.InitialDirectory = IO.Path.GetDirectoryName(path)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    Dim box = CType(field("fileNameComboBox"), ComboBox)
