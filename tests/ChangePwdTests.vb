@@ -19,17 +19,12 @@ Public Class ChangePwdTests
             Assert.True(PumpUntil(Function() Not Global.SelmeZo.ComEnable))
 
             ' Reconnect: the old password is refused and the dialog stays open for the new one.
-            ClickWhenShown(Of Global.SelmeZo.Verify)(Function(v)
-                                                         v.txtPwd.Text = "Cold_123"
-                                                         v.btnOk.PerformClick()
-                                                         v.txtPwd.Text = "Warm_456"
-                                                         Return v.btnOk
-                                                     End Function)
-            ClickWhenShown(Of Global.SelmeZo.Connect)(Function(c)
-                                                          c.btnAotuConnnect.PerformClick()
-                                                          Return c.btnClose
-                                                      End Function)
-            Forms.DataloggerMain.ConnectToolStripMenuItem.PerformClick()
+            LoggerLink.AutoConnect(Function(v)
+                                       v.txtPwd.Text = "Cold_123"
+                                       v.btnOk.PerformClick()
+                                       v.txtPwd.Text = "Warm_456"
+                                       Return v.btnOk
+                                   End Function)
             Assert.Equal("Wrong Password", link.Messages.Last())
             Assert.True(Global.SelmeZo.ComEnable)
         End Using

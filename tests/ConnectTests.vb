@@ -26,17 +26,12 @@ Public Class ConnectTests
     Sub WrongPasswordKeepsTheDialogOpenAndCancelLeavesItUnconnected()
         Using link As New LoggerLink()
             Dim stayedOpen = False
-            ClickWhenShown(Of Global.SelmeZo.Verify)(Function(v)
-                                                         v.txtPwd.Text = "Cold_124"
-                                                         v.btnOk.PerformClick()
-                                                         stayedOpen = v.Visible
-                                                         Return v.btnCancel
-                                                     End Function)
-            ClickWhenShown(Of Global.SelmeZo.Connect)(Function(c)
-                                                          c.btnAotuConnnect.PerformClick()
-                                                          Return c.btnClose
-                                                      End Function)
-            Forms.DataloggerMain.ConnectToolStripMenuItem.PerformClick()
+            LoggerLink.AutoConnect(Function(v)
+                                       v.txtPwd.Text = "Cold_124"
+                                       v.btnOk.PerformClick()
+                                       stayedOpen = v.Visible
+                                       Return v.btnCancel
+                                   End Function)
             Assert.Equal({"Wrong Password"}, link.Messages)
             Assert.True(stayedOpen)
             Assert.False(ComEnable)

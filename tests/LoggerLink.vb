@@ -92,16 +92,21 @@ Public Class LoggerLink
     ''' Close: the program is connected as a user connects it.
     ''' </summary>
     Sub Connect(Optional ByVal password As String = Nothing)
-        ClickWhenShown(Of Global.SelmeZo.Verify)(Function(v)
-                                                     v.txtPwd.Text = If(password, Global.SelmeZo.strLoggerPwd)
-                                                     Return v.btnOk
-                                                 End Function)
+        AutoConnect(Function(v)
+                        v.txtPwd.Text = If(password, Global.SelmeZo.strLoggerPwd)
+                        Return v.btnOk
+                    End Function)
+        Assert.True(Global.SelmeZo.ComEnable, "not connected: " & String.Join(" | ", Messages))
+    End Sub
+
+    ''' <summary>File > Connect > auto connect, the password dialog answered by verify, then Close.</summary>
+    Shared Sub AutoConnect(ByVal verify As Func(Of Global.SelmeZo.Verify, Button))
+        ClickWhenShown(verify)
         ClickWhenShown(Of Global.SelmeZo.Connect)(Function(c)
                                                       c.btnAotuConnnect.PerformClick()
                                                       Return c.btnClose
                                                   End Function)
         Forms.DataloggerMain.ConnectToolStripMenuItem.PerformClick()
-        Assert.True(Global.SelmeZo.ComEnable, "not connected: " & String.Join(" | ", Messages))
     End Sub
 
     Sub Dispose() Implements IDisposable.Dispose

@@ -37,24 +37,3 @@ Public Class RetrieveTests
         End Using
     End Sub
 End Class
-
-Module LoggerForms
-    ''' <summary>
-    ''' Clicks a button of the form once its own Load has ended and it is shown. The Loads that talk to
-    ''' the logger pump messages while they wait for it, so a form can be visible before it is filled.
-    ''' </summary>
-    Sub ClickAfterLoad(Of T As Form)(ByVal form As T, ByVal pick As Func(Of T, Button))
-        Dim loaded = False
-        Dim onLoad As EventHandler = Sub() loaded = True
-        AddHandler form.Load, onLoad
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   If loaded AndAlso form.Visible Then
-                                       timer.Stop()
-                                       RemoveHandler form.Load, onLoad
-                                       pick(form).PerformClick()
-                                   End If
-                               End Sub
-        timer.Start()
-    End Sub
-End Module
