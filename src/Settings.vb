@@ -303,7 +303,7 @@ NoWarning:
 PassData:
         blinit = False
         DownloadFlag = False
-        EnableDownload = True
+        EnableDownload = (Value = vbYes)
         Me.Close()
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
@@ -559,7 +559,7 @@ NoWarning:
 PassData:
         blinit = False
         DownloadFlag = False
-        EnableDownload = True
+        EnableDownload = (Value = vbYes)
         Me.Close()
     End Sub
     Function AlarmTextNumCheck(ByRef text As String) As Boolean

@@ -46,13 +46,13 @@ Public Class Verify
         ' Start is the last position, so only the newest character is checked.
         ykss = Asc(Mid(txtPwd.Text, ikss, ikss))
 
-        ' Accepted ASCII: underscore, 1-9, A-Z, a-z. Anything else only warns and stays in the
+        ' Accepted ASCII: underscore, 0-9, A-Z, a-z. Anything else only warns and stays in the
         ' text.
         If ykss = 95 Then
 
         Else
 
-            If ykss >= 49 And ykss <= 57 Then
+            If ykss >= 48 And ykss <= 57 Then
 
             Else
 

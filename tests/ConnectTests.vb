@@ -23,6 +23,22 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
+    Sub APasswordWithAZeroTypesWithoutWarningAndConnects()
+        Dim memory = LoggerLink.Sample()
+        LoggerLink.Patch(memory, 1, 64, "4963655F32303236")                 ' password "Ice_2026"
+        Using link As New LoggerLink(memory)
+            LoggerLink.AutoConnect(Function(v)
+                                       For Each key In "Ice_2026"
+                                           v.txtPwd.Text &= key
+                                       Next
+                                       Return v.btnOk
+                                   End Function)
+            Assert.Empty(link.Messages)
+            Assert.True(ComEnable)
+        End Using
+    End Sub
+
+    <Fact>
     Sub WrongPasswordKeepsTheDialogOpenAndCancelLeavesItUnconnected()
         Using link As New LoggerLink()
             Dim stayedOpen = False

@@ -36,6 +36,7 @@ Public Class SettingsTests
             Forms.DataloggerMain.MI3Strip1.PerformClick()
             Assert.Contains(link.Log, Function(l) l.StartsWith("20-"))
             Assert.Contains(link.Log, Function(l) l.StartsWith("23-"))
+            Assert.False(Forms.Download.Visible)
 
             Dim r = Forms.Retrieve
             ClickAfterLoad(r, Function(f) f.btnClose)
@@ -79,6 +80,7 @@ Public Class SettingsTests
             ClickAfterLoad(Forms.Settings, Function(s) s.btnRestore)
             Forms.DataloggerMain.MI3Strip1.PerformClick()
             Assert.Empty(link.Messages)
+            Assert.False(Forms.Download.Visible)
 
             Assert.Equal(0, G.GetDeviceSetting())
             Dim got = G.GetInSetting
