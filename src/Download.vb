@@ -1537,6 +1537,8 @@ Public Class Download
             GlobalVar.Downloading = True
             DownloadSummaryInit()
             GlobalVar.OpenFlag = True
+            FilterEvent = 0                                             'After Open, "filter" clear to none filter status
+            FilterEnable = False
             dgvDownload.DataSource = Nothing
             Pesgo1.PeFunction.Reset()                                   'Reset PESGO OUI to default
             Pesgo1.Refresh()

@@ -60,7 +60,17 @@ Public Class ReportTests
 
     <Fact>
     Sub TablePreviewListsTheRowsShown()
+        ' A filter on the data shown before steers the preview no more once a file is opened.
         Dim d = DownloadTests.OpenDlog(DownloadTests.WriteDlog())
+        d.tabDownload.SelectedIndex = 2
+        ClickWhenShown(Of Global.SelmeZo.Filter)(Function(f)
+                                                     f.txtSampleF.Text = "3"
+                                                     f.txtSampleT.Text = ""
+                                                     f.txtSampleT.Text = "5"
+                                                     Return f.btnSelect
+                                                 End Function)
+        d.btnFilter.PerformClick()
+        DownloadTests.OpenDlog(DownloadTests.WriteDlog())
         Dim p As Dictionary(Of String, String) = Nothing
         Dim text = Preview(d, 2, p)
         Assert.Equal(d.labTableTitle.Text & d.txtTableTitle.Text, p("Title"))
@@ -68,4 +78,5 @@ Public Class ReportTests
         Assert.Equal(DownloadTests.Readings.Length + 4, text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length)
         Assert.Equal("Destination GMT+08:00", MainDataSet.DataTable1.Columns(2).ColumnName)
     End Sub
+
 End Class
