@@ -1,13 +1,15 @@
 #!/usr/bin/env bash
 # Starts SelmeZo with the logger stand-in on COM3: builds the program, the stand-in and the pty shim,
 # makes the COM3/DEV3 pseudo-terminal pair with socat in the program's folder, starts the stand-in on
-# DEV3 with the sample memory, lists COM3 in a Mono registry of its own, and runs the program there.
+# DEV3 with the sample memory, lists COM3 in a Mono registry of its own, sets up the PDF printer
+# (stubs/printer.sh), and runs the program there.
 # What it started ends when the program ends. Needs a display (or: xvfb-run -a bash stubs/start.sh).
 set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 dotnet build "$root/src/SelmeZo.vbproj" -nologo -v q
 dotnet build "$root/stubs/Logger/LoggerStandIn.vbproj" -nologo -v q
 gcc -shared -fPIC -O2 -o "$root/stubs/ptyshim.so" "$root/stubs/ptyshim.c" -ldl
+bash "$root/stubs/printer.sh"
 shim="$root/stubs/ptyshim.so"
 
 cd "$root/src/bin/Debug"   # Mono opens the port "COM3" as a file in the current folder

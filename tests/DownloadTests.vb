@@ -100,7 +100,7 @@ Public Class DownloadTests
     End Sub
 
     ''' <summary>Connects to the stand-in, opens Data > Download and presses Download.</summary>
-    Private Shared Function DownloadFrom(ByVal link As LoggerLink) As Download
+    Friend Shared Function DownloadFrom(ByVal link As LoggerLink) As Download
         link.Connect()
         SysTimeZoneH = 1
         SysTimeZoneM = 0

@@ -79,4 +79,43 @@ Public Class ReportTests
         Assert.Equal("Destination GMT+08:00", MainDataSet.DataTable1.Columns(2).ColumnName)
     End Sub
 
+    ''' <summary>The PDF printer's completed jobs, as lpstat lists them, a line each.</summary>
+    Private Shared Function CompletedJobs() As Integer
+        Using lpstat = Process.Start(New ProcessStartInfo("lpstat", "-W completed -o PDF") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim lines = lpstat.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+            lpstat.WaitForExit()
+            Return lines
+        End Using
+    End Function
+
+    <Fact>
+    Sub PrintOnEachTabGivesAJobAndGraphPreviewShowsAPage()
+        Using link As New LoggerLink()
+            Dim d = DownloadTests.DownloadFrom(link)
+            For Each index In {0, 1, 2}
+                Dim before = CompletedJobs()
+                d.tabDownload.SelectedIndex = index
+                d.btnPrint.PerformClick()
+                Assert.True(PumpUntil(Function() CompletedJobs() > before, 60), "no completed job on the PDF printer for tab " & index)
+                Assert.True(d.Visible)
+            Next
+
+            Dim pages = 0
+            AddHandler d.PrintDocument1.PrintPage, Sub() pages += 1
+            Dim till = DateTime.Now.AddSeconds(20)
+            Dim timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       Dim preview = Application.OpenForms.OfType(Of PrintPreviewDialog)().FirstOrDefault()
+                                       If preview IsNot Nothing AndAlso preview.Visible AndAlso (pages > 0 OrElse DateTime.Now > till) Then
+                                           timer.Stop()
+                                           preview.Close()
+                                       End If
+                                   End Sub
+            timer.Start()
+            d.tabDownload.SelectedIndex = 1
+            d.btnPreview.PerformClick()
+            Assert.Equal(1, pages)
+            Assert.Empty(link.Messages)
+        End Using
+    End Sub
 End Class

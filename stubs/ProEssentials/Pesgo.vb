@@ -1,8 +1,10 @@
 ' Stand-in for the Gigasoft ProEssentials scientific graph control (Pesgo), a commercial
 ' renderer that no package registry here serves. It keeps every value the program sets on it
-' so they can be read back, and draws nothing beyond a plain control.
+' so they can be read back, and draws plainly only the title, the readings line and the
+' annotation lines: no axes, grid, zoom, cursor or export.
 Imports System.Collections.Generic
 Imports System.Drawing
+Imports System.Linq
 Imports System.Windows.Forms
 
 Namespace Gigasoft.ProEssentials
@@ -191,6 +193,12 @@ Namespace Gigasoft.ProEssentials
 
     Public Class IndexedValues(Of T)
         Private ReadOnly values As New Dictionary(Of Integer, T)
+        ''' <summary>The indexes that have been set.</summary>
+        Friend ReadOnly Property Indexes As IEnumerable(Of Integer)
+            Get
+                Return values.Keys
+            End Get
+        End Property
         Default Public Property Item(ByVal index As Integer) As T
             Get
                 Dim v As T = Nothing
@@ -232,7 +240,7 @@ Namespace Gigasoft.ProEssentials
         End Sub
     End Class
 
-    ''' <summary>The scientific graph control: keeps what is set on it, draws a plain control.</summary>
+    ''' <summary>The scientific graph control: keeps what is set on it, draws its title, readings and annotation lines.</summary>
     Public Class Pesgo
         Inherits UserControl
 
@@ -263,6 +271,56 @@ Namespace Gigasoft.ProEssentials
             PeColor = New PeColorProperties
             PeString = New PeStringProperties
             PeAnnotation = New PeAnnotationProperties
+            Invalidate()
+        End Sub
+
+        ''' <summary>
+        ''' The titles at the top; below them subset 0's readings as one line, x by point index, y
+        ''' between the manual minimum and maximum where both are set, else the readings' own; and
+        ''' each annotation line across the plot at its value, colour and text.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim g = e.Graphics
+            Dim top = 4.0F
+            For Each title In {PeString.MainTitle, PeString.SubTitle}
+                If Not String.IsNullOrEmpty(title) Then
+                    g.DrawString(title, Font, Brushes.Black, (Width - g.MeasureString(title, Font).Width) / 2, top)
+                    top += Font.Height + 2
+                End If
+            Next
+            Dim plot As New RectangleF(10, top + 10, Width - 20, Height - top - 20)
+            If plot.Width <= 0 OrElse plot.Height <= 0 Then Return
+
+            Dim readings = Enumerable.Range(0, PeData.Points).Select(Function(i) PeData.Y(0, i)).ToList()
+            Dim minY, maxY As Double
+            If PeGrid.Configure.ManualScaleControlY = Enums.ManualScaleControl.MinMax Then
+                minY = PeGrid.Configure.ManualMinY
+                maxY = PeGrid.Configure.ManualMaxY
+            ElseIf readings.Count > 0 Then
+                minY = readings.Min()
+                maxY = readings.Max()
+            End If
+            If maxY <= minY Then maxY = minY + 1
+            Dim yOf = Function(v As Double) CSng(plot.Bottom - (v - minY) / (maxY - minY) * plot.Height)
+            g.DrawRectangle(Pens.Gray, plot.X, plot.Y, plot.Width, plot.Height)
+
+            If readings.Count = 1 Then
+                g.FillRectangle(Brushes.Navy, plot.X + plot.Width / 2 - 2, yOf(readings(0)) - 2, 4, 4)
+            ElseIf readings.Count > 1 Then
+                g.DrawLines(Pens.Navy, readings.Select(Function(v, i) New PointF(plot.X + i * plot.Width / (readings.Count - 1), yOf(v))).ToArray())
+            End If
+
+            If PeAnnotation.Show Then
+                Dim lines = PeAnnotation.Line
+                For Each i In lines.YAxis.Indexes
+                    Dim y = yOf(lines.YAxis(i))
+                    Using pen As New Pen(lines.YAxisColor(i)), brush As New SolidBrush(lines.YAxisColor(i))
+                        g.DrawLine(pen, plot.X, y, plot.Right, y)
+                        If lines.YAxisText(i) IsNot Nothing Then g.DrawString(lines.YAxisText(i), Font, brush, plot.X + 2, y - Font.Height)
+                    End Using
+                Next
+            End If
         End Sub
     End Class
 

@@ -1,7 +1,7 @@
 ' Stand-in for the report viewer control and its local report (Microsoft.Reporting.WinForms),
 ' a renderer that no package registry here serves. It reads the parameter names that a report
-' definition (.rdlc) declares, refuses others as the real control does, renders one blank page,
-' and shows the report's parameters and its data source's rows as plain text lines.
+' definition (.rdlc) declares, refuses others as the real control does, renders one blank page
+' as an EMF, and shows the report's parameters and its data source's rows as plain text lines.
 Imports System.Collections.Generic
 Imports System.Collections.ObjectModel
 Imports System.Data
@@ -58,16 +58,37 @@ Namespace Microsoft.Reporting.WinForms
             Parameters(parameter.Name) = parameter.Values(0)
         End Sub
 
-        ''' <summary>Renders the report as one blank page handed to the stream callback.</summary>
+        ''' <summary>
+        ''' Renders the report as one blank EMF page (a header and an end-of-file record) handed to
+        ''' the stream callback, sized by PageWidth and PageHeight in deviceInfo (A4 if not given).
+        ''' </summary>
         Public Function Render(ByVal format As String, ByVal deviceInfo As String, ByVal createStream As CreateStreamCallback, ByRef warnings As Warning()) As Integer
             warnings = New Warning() {}
-            Dim stream = createStream("Page1", "png", Encoding.UTF8, "image/png", True)
-            Using page As New Bitmap(827, 1169)
-                Using g = Graphics.FromImage(page)
-                    g.Clear(Color.White)
-                End Using
-                page.Save(stream, ImageFormat.Png)
-            End Using
+            Dim info = XElement.Parse(deviceInfo)
+            Dim mm = Function(name As String, fallback As Double) As Double
+                         Dim value = CStr(info.Element(name))
+                         If value Is Nothing Then Return fallback
+                         Dim unit = value.TrimStart("0123456789.".ToCharArray())
+                         Dim number = Double.Parse(value.Substring(0, value.Length - unit.Length), Globalization.CultureInfo.InvariantCulture)
+                         Return number * If(unit = "cm", 10, If(unit = "in", 25.4, 1))
+                     End Function
+            Dim widthMm = mm("PageWidth", 210), heightMm = mm("PageHeight", 297)
+            Dim widthPx = CInt(widthMm / 25.4 * 96), heightPx = CInt(heightMm / 25.4 * 96)
+
+            Dim stream = createStream("Page1", "emf", Encoding.UTF8, "image/x-emf", True)
+            Dim w As New BinaryWriter(stream)
+            ' EMR_HEADER: type 1, 108 bytes; bounds in pixels, frame in 0.01 mm; " EMF", version,
+            ' file size, 2 records, 1 handle; reference device in pixels and millimetres; no
+            ' pixel format, no OpenGL; the device in micrometres.
+            For Each v In {1, 108, 0, 0, widthPx - 1, heightPx - 1, 0, 0, CInt(widthMm * 100), CInt(heightMm * 100), &H464D4520, &H10000, 128, 2, 1, 0, 0, 0,
+                           widthPx, heightPx, CInt(widthMm), CInt(heightMm), 0, 0, 0, CInt(widthMm * 1000), CInt(heightMm * 1000)}
+                w.Write(v)
+            Next
+            ' EMR_EOF: type 14, 20 bytes, no palette entries, their offset, and its own size.
+            For Each v In {14, 20, 0, 16, 20}
+                w.Write(v)
+            Next
+            w.Flush()
             Return 1
         End Function
 
