@@ -60,19 +60,18 @@ Namespace Microsoft.Reporting.WinForms
 
         ''' <summary>
         ''' Renders the report as one blank EMF page (a header and an end-of-file record) handed to
-        ''' the stream callback, sized by PageWidth and PageHeight in deviceInfo (A4 if not given).
+        ''' the stream callback, sized by PageWidth and PageHeight in deviceInfo.
         ''' </summary>
         Public Function Render(ByVal format As String, ByVal deviceInfo As String, ByVal createStream As CreateStreamCallback, ByRef warnings As Warning()) As Integer
             warnings = New Warning() {}
             Dim info = XElement.Parse(deviceInfo)
-            Dim mm = Function(name As String, fallback As Double) As Double
+            Dim mm = Function(name As String) As Double
                          Dim value = CStr(info.Element(name))
-                         If value Is Nothing Then Return fallback
                          Dim unit = value.TrimStart("0123456789.".ToCharArray())
                          Dim number = Double.Parse(value.Substring(0, value.Length - unit.Length), Globalization.CultureInfo.InvariantCulture)
                          Return number * If(unit = "cm", 10, If(unit = "in", 25.4, 1))
                      End Function
-            Dim widthMm = mm("PageWidth", 210), heightMm = mm("PageHeight", 297)
+            Dim widthMm = mm("PageWidth"), heightMm = mm("PageHeight")
             Dim widthPx = CInt(widthMm / 25.4 * 96), heightPx = CInt(heightMm / 25.4 * 96)
 
             Dim stream = createStream("Page1", "emf", Encoding.UTF8, "image/x-emf", True)
