@@ -44,10 +44,14 @@ Public Class Connect
         cbComName.Items.Clear() 'clear all the items
 
         Dim objRegistryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Hardware\DeviceMap\SerialComm")
-        Dim nValueCount As Integer = objRegistryKey.ValueCount
+        ' The key is missing while no serial port is registered; that reads as no port at all.
+        Dim nValueCount As Integer = 0
         Dim nValueIndex As Integer
-        Dim arrValueNames As String()
-        arrValueNames = objRegistryKey.GetValueNames()
+        Dim arrValueNames As String() = {}
+        If objRegistryKey IsNot Nothing Then
+            nValueCount = objRegistryKey.ValueCount
+            arrValueNames = objRegistryKey.GetValueNames()
+        End If
 
         Dim arrResult As String()
         arrResult = Nothing
@@ -56,7 +60,7 @@ Public Class Connect
         nValueIndex = 0
 
         Dim strValueName As String = Nothing
-        For Each strValueName In objRegistryKey.GetValueNames()
+        For Each strValueName In arrValueNames
 
             ' Only ports whose registry value name contains "\Device\Silabser" are kept. The value
             ' data is the port name, such as "COM3".
@@ -65,6 +69,7 @@ Public Class Connect
                 nValueIndex = nValueIndex + 1
             End If
         Next
+        If objRegistryKey IsNot Nothing Then objRegistryKey.Close()
 
         If nValueIndex < nValueCount Then
             ' Shrinks the array to the ports found. With none found this gives a zero-length

@@ -72,9 +72,11 @@ Public Class DataloggerMain
         Dim RngCnt As Integer
         Dim TrgCnt As Integer
         Dim RxCnt As Integer
+        Dim ReCnt As Integer
         Dim inputbuf() As Byte
         RngCnt = 0
         TrgCnt = 0
+        ReCnt = 0
         ' Appends the checksum once, before the ReTransmit label, so a resend does not add a
         ' second checksum. inbuffer grows by one byte, so buflen is read again.
         CheckSum(0, inbuffer)
@@ -116,10 +118,11 @@ ReTransmit:
         If RdBytes = 0 Then
             Return 2
         ElseIf inputbuf(0) = 95 Then
-            If TrgCnt = 2 Then
+            ' ReCnt counts the resends, so a third 0x5F in a row gives up with 3.
+            If ReCnt = 2 Then
                 Return 3
             Else
-                TrgCnt = TrgCnt + 1
+                ReCnt = ReCnt + 1
                 GoTo ReTransmit
             End If
         Else
@@ -139,8 +142,13 @@ ReTransmit:
 
         RxCnt = UART.BytesToRead
         Do While RxCnt = 0
-            ' Waits until at least one byte is available.
+            ' Waits for at least one byte, for at most 99 delays of 1000 ticks, and returns 1 if
+            ' none comes or the port is closed meanwhile.
             SysDelay(1000)
+            RngCnt = RngCnt + 1
+            If RngCnt >= 99 Or Not UART.IsOpen() Then
+                Return 1
+            End If
             RxCnt = UART.BytesToRead
         Loop
 
@@ -298,11 +306,11 @@ ReTransmit:
             MsgBox("Logger is downloading. Please waitting download finish!")
         Else
             Retrieve.ShowDialog()
-        End If
 
-        ' Retrieve may have started a download while it was shown.
-        If Downloading = True Then
-            MsgBox("Logger is downloading. Please waitting download finish!")
+            ' Retrieve may have started a download while it was shown.
+            If Downloading = True Then
+                MsgBox("Logger is downloading. Please waitting download finish!")
+            End If
         End If
 
     End Sub

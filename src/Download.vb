@@ -128,6 +128,7 @@ Public Class Download
         If Not GlobalVar.VerifyDevice() Then
             GlobalVar.ResetComEnable = True
             MsgBox("Device verify error")
+            GlobalVar.Downloading = False
             Me.Close()
             Return
         End If
@@ -280,14 +281,15 @@ Public Class Download
         LinesOfData = 0
         RecordPoint = 0
         DataPerPage = 0
-        ' PageAdr at or below iPageNum means the memory has not wrapped. Pages are read in order,
+        ' PageAdr below iPageNum means the memory has not wrapped. Pages are read in order,
         ' and the final partial page comes from LastPageData, read earlier by ReadLastPage.
-        If GlobalVar.PageAdr <= GlobalVar.DownloadSetting.iPageNum Then              'if download data hasn't overwrite the original data, only read page from "3~lastpage", Eg. "0" mean First page"1" mean Second page, data start from page1 mean real data from Second page to Last page
+        If GlobalVar.PageAdr < GlobalVar.DownloadSetting.iPageNum Then              'if download data hasn't overwrite the original data, only read page from "3~lastpage", Eg. "0" mean First page"1" mean Second page, data start from page1 mean real data from Second page to Last page
             For i = 0 To GlobalVar.PageAdr
                 Application.DoEvents()
                 If Not GlobalVar.ComEnable Then
                     GlobalVar.Downloading = False
                     Me.Close()
+                    Exit Sub
                 End If
                 If boolStopDownload Then
                     GlobalVar.Downloading = False
@@ -365,6 +367,7 @@ Public Class Download
                 If Not GlobalVar.ComEnable Then
                     GlobalVar.Downloading = False
                     Me.Close()
+                    Exit Sub
                 End If
                 If boolStopDownload Then
                     GlobalVar.Downloading = False
@@ -470,20 +473,20 @@ Public Class Download
         '#############  check the time zone ############# 
         DestinDT = OriginDT
         ' Destination time = origin - logger hours + system hours. Logger +08 and system +01 move
-        ' it back 7 hours. Both the hour and minute adjustments run only when the hour parts
-        ' differ.
-        If GlobalVar.DownloadSetting.iTimeZoneH <> GlobalVar.SysTimeZoneH Then
+        ' it back 7 hours. The adjustments run only when the zones differ, and the minute ones
+        ' only when either zone has minutes.
+        If GlobalVar.DownloadSetting.iTimeZoneH <> GlobalVar.SysTimeZoneH Or GlobalVar.DownloadSetting.iTimeZoneM <> GlobalVar.SysTimeZoneM Then
             DestinDT = DestinDT.AddHours(-GlobalVar.DownloadSetting.iTimeZoneH)                 'Subtract original time zone
             DestinDT = DestinDT.AddHours(GlobalVar.SysTimeZoneH)                                'Add customize time zone
-            If GlobalVar.DownloadSetting.iTimeZoneM <> GlobalVar.SysTimeZoneM Then
-                ' The minute part takes the sign of the hour part. For a logger at GMT-03:30 and a
+            If GlobalVar.DownloadSetting.iTimeZoneM <> 0 Or GlobalVar.SysTimeZoneM <> 0 Then
+                ' Each minute part takes the sign of its hour part. For a logger at GMT-03:30 and a
                 ' system at GMT+00:00, the result is +3 h and then +30 min.
                 If GlobalVar.DownloadSetting.iTimeZoneH < 0 Then
                     DestinDT = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iTimeZoneM)        'Add original minute
                 Else
                     DestinDT = DestinDT.AddMinutes(-GlobalVar.DownloadSetting.iTimeZoneM)       'Subtract original minute
                 End If
-                DestinDT = DestinDT.AddMinutes(GlobalVar.SysTimeZoneM)                          'Add customize time zone on minute
+                DestinDT = DestinDT.AddMinutes(If(GlobalVar.SysTimeZoneH < 0, -GlobalVar.SysTimeZoneM, GlobalVar.SysTimeZoneM)) 'Add customize time zone on minute, with the sign of its hours
             End If
         End If
     End Sub
@@ -627,7 +630,7 @@ Public Class Download
                 iTempVar1 = 1
             ElseIf GlobalVar.DownloadSetting.bModeOfRec = 1 Then                                'GlobalVar.DownloadSetting.bModeOfRec = Operating mode of recording
                 If (GlobalVar.TotalPoint) > ((GlobalVar.DownloadSetting.iPageNum * 124) / 2) Then
-                    iTempVar1 = (GlobalVar.RealPoint + 1)
+                    iTempVar1 = GlobalVar.RealPoint
                 End If
             Else
                 iTempVar1 = GlobalVar.RealPoint
@@ -712,8 +715,8 @@ Public Class Download
             ' DataTable1 columns 3 to 5 must keep those names. The ".#" strings are parsed back
             ' into MaxTemp and MinTemp, which the graph scale and the row colouring use.
             txtCH1AverageTemp.Text = Format(GlobalVar.MainDataSet.DataTable1.Compute(strAvgTemp, ""), ".#")
-            txtCH1MaxTemp.Text = Format(GlobalVar.MainDataSet.DataTable1.Compute(strMxTemp, ""), ".#")
-            txtCH1MinTemp.Text = Format(GlobalVar.MainDataSet.DataTable1.Compute(strMnTemp, ""), ".#")
+            txtCH1MaxTemp.Text = Format(GlobalVar.MainDataSet.DataTable1.Compute(strMxTemp, ""), "0.#")
+            txtCH1MinTemp.Text = Format(GlobalVar.MainDataSet.DataTable1.Compute(strMnTemp, ""), "0.#")
             MaxTemp = CSng(txtCH1MaxTemp.Text)
             MinTemp = CSng(txtCH1MinTemp.Text)
         Else
@@ -1462,6 +1465,7 @@ Public Class Download
     Private Sub btnOpenCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenCSV.Click
         Dim Result As Boolean
         btnDisable()
+        OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = "CSV File|*.csv"
         OpenFileDialog1.ShowDialog()
         If OpenFileDialog1.FileName = Nothing Then
@@ -1483,9 +1487,9 @@ Public Class Download
         MaxTemp = CSng(txtT3MaxTemp.Text)
         MinTemp = CSng(txtT3MinTemp.Text)
         GlobalVar.RealPoint = GlobalVar.MainDataSet.CSVTable.Rows.Count
-        ' TotalPoint = first sample number + row count, so first sample 33 with 3968 rows gives
-        ' 4001.
-        GlobalVar.TotalPoint = GlobalVar.MainDataSet.CSVTable.Rows(0)(0) + GlobalVar.RealPoint
+        ' TotalPoint = first sample number + row count - 1, the last sample number, so first sample
+        ' 33 with 3968 rows gives 4000.
+        GlobalVar.TotalPoint = GlobalVar.MainDataSet.CSVTable.Rows(0)(0) + GlobalVar.RealPoint - 1
         OriginDT = GlobalVar.MainDataSet.CSVTable.Rows(0)(1)
         DestinDT = GlobalVar.MainDataSet.CSVTable.Rows(0)(2)
         GlobalVar.CSVOpen = True
@@ -1552,10 +1556,10 @@ Public Class Download
                 Exit Sub
             End If
             GlobalVar.RealPoint = GlobalVar.MainDataSet.DataTable1.Rows.Count
-            ' TotalPoint = first sample number + row count. When it exceeds RealPoint, the start
-            ' time comes from the first row's origin column. Otherwise GetDateTime rebuilds it
-            ' from the loaded settings.
-            GlobalVar.TotalPoint = GlobalVar.MainDataSet.DataTable1.Rows(0)(0) + GlobalVar.RealPoint
+            ' TotalPoint = first sample number + row count - 1, the last sample number. When it
+            ' exceeds RealPoint, the start time comes from the first row's origin column.
+            ' Otherwise GetDateTime rebuilds it from the loaded settings.
+            GlobalVar.TotalPoint = GlobalVar.MainDataSet.DataTable1.Rows(0)(0) + GlobalVar.RealPoint - 1
 
             '#############################################################
             'check if original time matched with shift time.
@@ -1564,16 +1568,16 @@ Public Class Download
             If GlobalVar.TotalPoint > GlobalVar.RealPoint Then
                 OriginDT = GlobalVar.MainDataSet.DataTable1.Rows(0)(1)
                 DestinDT = OriginDT
-                If GlobalVar.DownloadSetting.iTimeZoneH <> GlobalVar.SysTimeZoneH Then
+                If GlobalVar.DownloadSetting.iTimeZoneH <> GlobalVar.SysTimeZoneH Or GlobalVar.DownloadSetting.iTimeZoneM <> GlobalVar.SysTimeZoneM Then
                     DestinDT = DestinDT.AddHours(-GlobalVar.DownloadSetting.iTimeZoneH)         'Subtract original time zone
                     DestinDT = DestinDT.AddHours(GlobalVar.SysTimeZoneH)                        'Add customize time zone
-                    If GlobalVar.DownloadSetting.iTimeZoneM <> GlobalVar.SysTimeZoneM Then
+                    If GlobalVar.DownloadSetting.iTimeZoneM <> 0 Or GlobalVar.SysTimeZoneM <> 0 Then
                         If GlobalVar.DownloadSetting.iTimeZoneH < 0 Then
                             DestinDT = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iTimeZoneM)
                         Else
                             DestinDT = DestinDT.AddMinutes(-GlobalVar.DownloadSetting.iTimeZoneM)   'Subtract original minute
                         End If
-                        DestinDT = DestinDT.AddMinutes(GlobalVar.SysTimeZoneM)                  'Add customize time zone on minute
+                        DestinDT = DestinDT.AddMinutes(If(GlobalVar.SysTimeZoneH < 0, -GlobalVar.SysTimeZoneM, GlobalVar.SysTimeZoneM)) 'Add customize time zone on minute, with the sign of its hours
                     End If
                     If GlobalVar.SysTimeZoneH > 0 Then
                         strTmpDestin = "+"
@@ -1758,8 +1762,9 @@ Public Class Download
     Public Sub DataTable2Txt(ByVal table As DataTable, ByVal filename As String, ByVal sepChar As String)
         Dim writer As StreamWriter = Nothing
 
+        ' Created before Try, so a file that cannot be created leaves no writer for Finally.
+        writer = New StreamWriter(filename)                 'Create or open the file for writing 
         Try
-            writer = New StreamWriter(filename)             'Create or open the file for writing 
             ' ReadDlog rejects a file whose first line differs from labSumOfDLdata.Text, so
             ' changing that label's text makes earlier dlog files unreadable.
             writer.WriteLine(labSumOfDLdata.Text)           'Title for download data
@@ -1816,8 +1821,8 @@ Public Class Download
             writer.WriteLine("@" & GlobalVar.DownloadSetting.bChAlStatus1)
             writer.WriteLine("@" & GlobalVar.DownloadSetting.iChHiAldata1)
             writer.WriteLine("@" & GlobalVar.DownloadSetting.iChLoAldata1)
+            writer.Close()
         End Try
-        writer.Close()
 
     End Sub
 

@@ -137,6 +137,7 @@ Public Class Filter
         If Initialed = False Then Return
         If txtSampleT.Text.Length = 0 Then Return
         TextChkNum(txtSampleT.Text)
+        If txtSampleT.Text.Length = 0 Then Return
         ' Zero and values above TotalPoint are rejected, and the box goes back to the loaded end
         ' point.
         If CInt(txtSampleT.Text) = 0 Then
@@ -160,6 +161,7 @@ Public Class Filter
         If Initialed = False Then Return
         If txtSampleF.Text.Length = 0 Then Return
         TextChkNum(txtSampleF.Text)
+        If txtSampleF.Text.Length = 0 Then Return
         ' Zero and values above TotalPoint are rejected, and the box goes back to the loaded start
         ' point.
         If CInt(txtSampleF.Text) = 0 Then
@@ -236,7 +238,7 @@ Public Class Filter
     ''' <summary>
     ''' Replaces both bounds with the whole-table Max and Min of the column for the new unit (an
     ''' empty filter covers all rows). MaxTemp and MinTemp then limit later edits in that unit. With
-    ''' ".#", 23.46 shows as "23.5" and 0.5 as ".5".
+    ''' "0.#", 23.46 shows as "23.5" and 0.5 as "0.5".
     ''' </summary>
     Private Sub cbTempUnit_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbTempUnit.SelectedIndexChanged
         If Initialed = False Then Return
@@ -252,15 +254,16 @@ Public Class Filter
             SelectFunctionU = "Max(K)"
             SelectFunctionL = "Min(K)"
         End If
-        txtTempRangeU.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionU, ""), ".#")
-        txtTempRangeL.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionL, ""), ".#")
+        txtTempRangeU.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionU, ""), "0.#")
+        txtTempRangeL.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionL, ""), "0.#")
         MaxTemp = CSng(MainDataSet.DataTable1.Compute(SelectFunctionU, ""))
         MinTemp = CSng(MainDataSet.DataTable1.Compute(SelectFunctionL, ""))
     End Sub
 
     Private Sub txtTempRangeU_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTempRangeU.Leave
         TextErrorChk(txtTempRangeU.Text)
-        If txtTempRangeU.Text.Length = 0 Then
+        ' A lone "-" is no number either, so it is put back like an empty box.
+        If txtTempRangeU.Text.Length = 0 OrElse Not IsNumeric(txtTempRangeU.Text) Then
             ResetTemp(0)
             Return
         End If
@@ -287,7 +290,7 @@ Public Class Filter
 
     Private Sub txtTempRangeL_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTempRangeL.Leave
         TextErrorChk(txtTempRangeL.Text)
-        If txtTempRangeL.Text.Length = 0 Then
+        If txtTempRangeL.Text.Length = 0 OrElse Not IsNumeric(txtTempRangeL.Text) Then
             ResetTemp(1)
             Return
         End If
@@ -417,9 +420,10 @@ Public Class Filter
     End Function
 
     ''' <summary>
-    ''' Returns True when the text holds any character other than a digit or ".", and True for empty
-    ''' text. The text is passed ByRef, so a rewritten value is written back to the caller's
-    ''' property and raises its TextChanged again.
+    ''' Returns True when the text holds any character other than a digit, and True for empty text.
+    ''' Such a character is taken out, so a sample number keeps digits alone. The text is passed
+    ''' ByRef, so a rewritten value is written back to the caller's property and raises its
+    ''' TextChanged again.
     ''' </summary>
     Public Function TextChkNum(ByRef text As String) As Boolean
         If text.Length = 0 Then
@@ -433,11 +437,9 @@ Public Class Filter
         For i As Integer = 1 To text.Length
             cht = Asc(Mid(text, i, i))
             If (cht >= 48 And cht <= 57) = False Then
-                If cht <> 46 Then
-                    chtaction = True
-                    SourceText = text.Remove(i - 1, 1)
-                    Err = Err + 1
-                End If
+                chtaction = True
+                SourceText = text.Remove(i - 1, 1)
+                Err = Err + 1
             End If
         Next
         text = SourceText
@@ -445,7 +447,7 @@ Public Class Filter
     End Function
 
     ''' <summary>
-    ''' Same character rule as TextChkNum, but empty text returns True and is left unchanged.
+    ''' Like TextChkNum, but "." is kept too, and empty text returns True and is left unchanged.
     ''' </summary>
     Public Function TextFloatNum(ByRef text As String) As Boolean
         If text.Length = 0 Then Return True
@@ -482,7 +484,7 @@ Public Class Filter
             ElseIf cbTempUnit.SelectedIndex = 2 Then
                 SelectFunctionU = "Max(K)"
             End If
-            txtTempRangeU.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionU, ""), ".#")
+            txtTempRangeU.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionU, ""), "0.#")
         ElseIf SelectHL = 1 Then
             Dim SelectFunctionL As String = ""
             If cbTempUnit.SelectedIndex = 0 Then
@@ -492,7 +494,7 @@ Public Class Filter
             ElseIf cbTempUnit.SelectedIndex = 2 Then
                 SelectFunctionL = "Min(K)"
             End If
-            txtTempRangeL.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionL, ""), ".#")
+            txtTempRangeL.Text = Format(MainDataSet.DataTable1.Compute(SelectFunctionL, ""), "0.#")
         End If
     End Sub
 End Class

@@ -192,8 +192,8 @@ Module GlobalVar
     Public Sub GetPageAddress(ByVal buf As Byte(), ByRef page As UInteger, ByRef num As Integer)
 
         Dim tHex As UShort() = New UShort() {buf(0), buf(1), buf(2)}
-        page = CType(tHex(2) << 0 And &HFF0000, UShort) Or CType(tHex(1) << 8 And &HFF00, UShort) Or (tHex(0) And &HFF)
-        ' Bytes 0 and 1 give the page number, low byte first. Byte 3 is the reading count in that
+        page = (CUInt(tHex(2)) << 16 And &HFF0000) Or CType(tHex(1) << 8 And &HFF00, UShort) Or (tHex(0) And &HFF)
+        ' Bytes 0 to 2 give the page number, low byte first. Byte 3 is the reading count in that
         ' page.
         num = buf(3)
     End Sub
@@ -291,6 +291,7 @@ Module GlobalVar
         If descret Then
             Return 2
         End If
+        GlobalVar.GetInSetting.bData_Page0 = inputArray
 
         descret = ReadPage(1, inputArray)
         If descret Then
@@ -919,7 +920,6 @@ Module GlobalVar
     Public Sub SetSerialNo()
         Dim index As Integer = 0
         Dim bytetemp(0 To Len(SetOutSetting.strSerialNo) - 1) As Byte
-        GlobalVar.SetOutSetting.strSerialNo = Nothing
         For index = 0 To Len(SetOutSetting.strSerialNo) - 1
             GlobalVar.SetOutSetting.bData_Page0(index) = Asc(Mid(SetOutSetting.strSerialNo, index + 1, index + 1))
         Next

@@ -212,6 +212,7 @@ Public Class Report
         ev.Graphics.FillRectangle(Brushes.White, adjustedRect)
 
         ev.Graphics.DrawImage(pageImage, adjustedRect)
+        pageImage.Dispose()
 
         ' Prepare for next page. Make sure we haven't hit the end.
         m_currentPageIndex += 1
@@ -234,11 +235,17 @@ Public Class Report
         Try
             AddHandler printDoc.PrintPage, AddressOf PrintPage
             m_currentPageIndex = 0
+            CancelFlag = False ' a flag left by an earlier failed job must not skip this job's first page
             ' Prints to the default printer with no print dialog.
             printDoc.Print()
         Catch ex As Exception
             CancelFlag = True ' Raise program flag (cancel breaker) to break the print job.
+            MsgBox(ex.Message)
         End Try
+        printDoc.Dispose()
+        For Each stream As Stream In m_streams
+            stream.Dispose()
+        Next
     End Sub
 
     Private Function CreateStream(ByVal name As String, ByVal fileNameExtension As String, ByVal encoding As Encoding, ByVal mimeType As String, ByVal willSeek As Boolean) As Stream

@@ -154,9 +154,9 @@ Public Class Retrieve
         _ByteArray(1) = CType(ByteArray(1), UInt16)
         _ByteArray(2) = CType(ByteArray(2), UInt16)
 
-        ' Byte 0 is the lowest part and byte 1 sits above it; for example bytes 0x10 and 0x02 give
-        ' 0x0210, which is 528.
-        Dim usByte As Integer = _ByteArray(2) << 0 And &HFF0000 Or _ByteArray(1) << 8 And &HFF00 Or _ByteArray(0) And &HFF
+        ' Byte 0 is the lowest part, byte 1 sits above it and byte 2 above that; for example bytes
+        ' 0x10 and 0x02 give 0x0210, which is 528.
+        Dim usByte As Integer = CInt(_ByteArray(2)) << 16 And &HFF0000 Or _ByteArray(1) << 8 And &HFF00 Or _ByteArray(0) And &HFF
         Dim ucByte As Integer = ByteArray(3)
 
         ' Each unit of usByte counts 62 readings and ucByte adds the rest; for example usByte 10
@@ -180,7 +180,7 @@ Public Class Retrieve
         End If
 
         ' The year is a two-digit value after 2000, so iYear 23 gives 2023.
-        StartTime = "20" & RetrieveSetting.iYear & "-" & RetrieveSetting.iMon & "-" & RetrieveSetting.iDay & _
+        StartTime = "20" & Format(RetrieveSetting.iYear, "00") & "-" & RetrieveSetting.iMon & "-" & RetrieveSetting.iDay & _
                         " " & RetrieveSetting.iHour & ":" & RetrieveSetting.iMin & ":" & RetrieveSetting.iSec
 
         ' lastTime keeps the start time before any delay is added; it is the value shown in

@@ -90,11 +90,13 @@ Public Class Settings
             ResetComEnable = True
             MsgBox("Connection error")
             Me.Close()
+            Exit Sub
         End If
         If Not (VerifyDevice()) Then
             ResetComEnable = True
             MsgBox("Device verify error")
             Me.Close()
+            Exit Sub
         End If
         SetOutSetting = GetInSetting
 
@@ -509,6 +511,10 @@ NoWarning:
             If chkbCh2Min.Checked = True Then
                 SetOutSetting.bChAlStatus2 = SetOutSetting.bChAlStatus2 Or 2
             End If
+            If Not IsNumeric(txtCh2Max.Text) Or Not IsNumeric(txtCh2Min.Text) Then
+                MsgBox("Please give alarm value")
+                Exit Sub
+            End If
             SetOutSetting.iChHiAldata2 = txtCh2Max.Text
             SetOutSetting.iChLoAldata2 = txtCh2Min.Text
         Else
@@ -523,6 +529,10 @@ NoWarning:
             End If
             If chkbCh3Min.Checked = True Then
                 SetOutSetting.bChAlStatus3 = SetOutSetting.bChAlStatus3 Or 2
+            End If
+            If Not IsNumeric(txtCh3Max.Text) Or Not IsNumeric(txtCh3Min.Text) Then
+                MsgBox("Please give alarm value")
+                Exit Sub
             End If
             SetOutSetting.iChHiAldata3 = (txtCh3Max.Text)
             SetOutSetting.iChLoAldata3 = (txtCh3Min.Text)
@@ -592,7 +602,7 @@ PassData:
     Function TextNumCheck(ByRef text As String) As Boolean
         Dim a As UInt16 = 0
         If text.Length = 0 Then
-            text = nothing
+            text = ""
             Return False
         End If
         a = Asc(Mid(text, text.Length, text.Length))
@@ -617,9 +627,9 @@ PassData:
         End If
         For I = 1 To text.Length
             a = Asc(Mid(text, I, I))
-            If (a <> &H21) AndAlso (a < &H23 And a <= &H26) AndAlso (a < &H28 And a <= &H2B) AndAlso (a <> &H2D) AndAlso (a <> &H40) AndAlso (a <> &H3D) AndAlso (a <> &H5E) AndAlso (a <> &H7E) AndAlso (a < &H30 And a <= &H39) AndAlso (a < &H61 And a <= &H7A) Then
+            If (a <> &H21) AndAlso (a < &H23 Or a > &H26) AndAlso (a < &H28 Or a > &H2B) AndAlso (a <> &H2D) AndAlso (a <> &H40) AndAlso (a <> &H3D) AndAlso (a <> &H5E) AndAlso (a <> &H7E) AndAlso (a < &H30 Or a > &H39) AndAlso (a < &H61 Or a > &H7A) AndAlso (a < &H41 Or a > &H5A) AndAlso (a <> &H5F) Then
                 bChk = True
-                strTmp = text.Remove(I - 1, 1)
+                strTmp = strTmp.Remove(I - 1 - S, 1)
                 S = S + 1
             End If
         Next
@@ -696,7 +706,7 @@ PassData:
                 txtSampleLog.Text = CInt(txtSampleLog.Text)
                 labNoSample.Text = Val(txtSampleLog.Text) & " out of possible 62000"
             Else
-                TextNumCheck(txtCh1Min.Text)
+                TextNumCheck(txtSampleLog.Text)
                 labNoSample.Text = "0 out of possible 62000"
             End If
         End If
@@ -953,6 +963,7 @@ PassData:
             txtEdDateTime.Enabled = True
             dtpDelayTime.Visible = True
             dtpDelayTime.Value = Format(NowDateTime.AddMinutes(1), "yyyy-MM-dd HH:mm:00")
+            NowTime = dtpDelayTime.Value
             If cbSampleInterval.SelectedIndex <= 5 Then
                 IntervalSec = IntervalTable(cbSampleInterval.SelectedIndex)
 
@@ -1076,6 +1087,8 @@ PassData:
                 ErrorCode = RealTimeStart(1, Buf)
             End While
             RealTimeStop()
+            ' A reply that is not a reading (0x7D) is asked for again.
+            If Buf(0) <> &H7D Then ErrorCode = 2
         Loop Until (Buf(0) = &H7D)
 
         Dim Bt As Integer = 0
@@ -1131,11 +1144,10 @@ PassData:
                 txtCh1Min.Text = "0"
                 Exit Sub
             End If
-        Else
-            If AlarmTextNumCheck(txtCh1Min.Text) = False Then
-                txtCh1Min.Text = "0"
-                Exit Sub
-            End If
+        End If
+        If AlarmTextNumCheck(txtCh1Min.Text) = False Then
+            txtCh1Min.Text = "0"
+            Exit Sub
         End If
         If CInt(txtCh1Min.Text) < MinAlarmDef Or CInt(txtCh1Min.Text) > MaxAlarmDef Then
             MsgBox("Minimum alarm over range")
@@ -1172,20 +1184,19 @@ PassData:
                 txtCh1Max.Text = "0"
                 Exit Sub
             End If
+        End If
+        If AlarmTextNumCheck(txtCh1Max.Text) = False Then
+            txtCh1Max.Text = "0"
+            Exit Sub
+        ElseIf CInt(txtCh1Max.Text) > MaxAlarmDef Or CInt(txtCh1Max.Text) < MinAlarmDef Then
+            MsgBox("Maximum alarm over range")
+            txtCh1Max.Text = MaxAlarmDef
         Else
-            If AlarmTextNumCheck(txtCh1Max.Text) = False Then
-                txtCh1Max.Text = "0"
-                Exit Sub
-            ElseIf CInt(txtCh1Max.Text) > MaxAlarmDef Or CInt(txtCh1Max.Text) < MinAlarmDef Then
-                MsgBox("Maximum alarm over range")
-                txtCh1Max.Text = MaxAlarmDef
-            Else
-                txtCh1Max.Text = CInt(txtCh1Max.Text)
-            End If
-            If CInt(txtCh1Max.Text) < CInt(txtCh1Min.Text) Then
-                MsgBox("Maximum alarm over range")
-                txtCh1Max.Text = MaxAlarmDef
-            End If
+            txtCh1Max.Text = CInt(txtCh1Max.Text)
+        End If
+        If CInt(txtCh1Max.Text) < CInt(txtCh1Min.Text) Then
+            MsgBox("Maximum alarm over range")
+            txtCh1Max.Text = MaxAlarmDef
         End If
     End Sub
     Private Sub txtCh1Max_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCh1Max.TextChanged

@@ -80,6 +80,17 @@ Public Class ConnectTests
         End Using
     End Sub
 
+    <Fact>
+    Sub NoSerialPortRegisteredIsReported()
+        Using link As New LoggerLink()
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Hardware\DeviceMap\SerialComm")
+            ClickWhenShown(Of Global.SelmeZo.Connect)(Function(c) c.btnClose)
+            Forms.DataloggerMain.ConnectToolStripMenuItem.PerformClick()
+            Assert.Equal({"Cannot find any COM port"}, link.Messages)
+            Assert.False(ComEnable)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(True, "Cannot find any datalogger")>
     <InlineData(False, "COM port connection error")>

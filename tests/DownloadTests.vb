@@ -144,27 +144,62 @@ Public Class DownloadTests
     End Function
 
     ''' <summary>
-    ''' Endless loop over a 4-page memory that has filled 6 pages and 10 readings: full page k sits on
-    ''' page 3 + k Mod 4, so the oldest kept readings are the last 52 of page 5. Each reading is its
-    ''' sample number in tenths, so every row must read its own sample number.
+    ''' Endless loop over a memory of the given pages (under 100) that has filled full pages and last
+    ''' readings: full page k sits on page 3 + k Mod pages. Each reading is its sample number in tenths.
     ''' </summary>
-    <Fact>
-    Sub DownloadOfWrappedEndlessLoopKeepsTheNewestReadings()
+    Private Shared Function EndlessMemory(ByVal pages As Integer, ByVal full As Integer, ByVal last As Integer) As List(Of String)
         Dim lines = LoggerLink.Sample().Take(2).ToList()
-        LoggerLink.Patch(lines, 0, 10, "0400")
+        LoggerLink.Patch(lines, 0, 10, pages.ToString("00") & "00")
         LoggerLink.Patch(lines, 1, 0, "01")
-        lines.Add(DataPage("0600000A", 373, 10))
-        For Each k In {4, 5, 2, 3}
-            lines.Add(DataPage("0000003E", k * 62 + 1, 62))
+        lines.Add(DataPage(full.ToString("X2") & "0000" & last.ToString("X2"), full * 62 + 1, last))
+        For j = 0 To pages - 1
+            lines.Add(DataPage("0000003E", (j + pages * ((full - 1 - j) \ pages)) * 62 + 1, 62))
         Next
-        Using link As New LoggerLink(lines)
+        Return lines
+    End Function
+
+    ''' <summary>
+    ''' A 4-page memory that has filled 6 pages and 10 readings keeps the last 52 of page 5 as its
+    ''' oldest; a 2-page memory that has filled both and has readings on the last page keeps the
+    ''' last 52 of its first page. Every row must read its own sample number.
+    ''' </summary>
+    <Theory>
+    <InlineData(4, 6, 10)>
+    <InlineData(2, 2, 10)>
+    Sub DownloadOfWrappedEndlessLoopKeepsTheNewestReadings(ByVal pages As Integer, ByVal full As Integer, ByVal last As Integer)
+        Using link As New LoggerLink(EndlessMemory(pages, full, last))
             Dim d = DownloadFrom(link)
             Dim rows = MainDataSet.DataTable1.Rows.Cast(Of DataRow)()
-            Assert.Equal(Enumerable.Range(135, 248).Select(Function(s) CStr(s)), rows.Select(Function(r) CStr(r("Sample"))))
+            Dim first = (full - pages) * 62 + last + 1
+            Assert.Equal(Enumerable.Range(first, pages * 62).Select(Function(s) CStr(s)), rows.Select(Function(r) CStr(r("Sample"))))
             Assert.Equal(rows.Select(Function(r) CStr(r("Sample"))), rows.Select(Function(r) CStr(CInt(r("C") * 10))))
-            Assert.Equal(New DateTime(2026, 12, 1, 8, 0, 0).AddMinutes(134 * 5), rows.First()(1))
-            Assert.Equal({"248", "Endless Loop"}, {d.txtTotalNum.Text, d.txtModeOfRec.Text})
+            Assert.Equal(New DateTime(2026, 12, 1, 8, 0, 0).AddMinutes((first - 1) * 5), rows.First()(1))
+            Assert.Equal({CStr(pages * 62), "Endless Loop"}, {d.txtTotalNum.Text, d.txtModeOfRec.Text})
         End Using
+    End Sub
+
+    <Fact>
+    Sub FullEndlessMemoryReopensFromItsDlogWithTheSameSummary()
+        Using link As New LoggerLink(EndlessMemory(2, 2, 0))
+            Dim d = DownloadFrom(link)
+            Dim summary = Function() {d.txtSTOri.Text, d.txtEDOri.Text, d.txtEDDes.Text, d.txtLoggerDuration.Text, d.txtTotalNum.Text}
+            Dim downloaded = summary()
+            Dim saved = TempFile(".dlog")
+            AnswerFileDialog(d.SaveFileDialog1, saved)
+            d.btnSave.PerformClick()
+            AnswerFileDialog(d.OpenFileDialog1, saved)
+            d.btnOpen.PerformClick()
+            Assert.Equal(downloaded, summary())
+            Assert.Equal("2026-12-01 18:15:00     GMT+08:00", downloaded(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AReadingOfZeroShowsAsTheMinimum()
+        Dim path = WriteDlog()
+        IO.File.WriteAllText(path, IO.File.ReadAllText(path).Replace(vbTab & ";9.5" & vbTab, vbTab & ";0" & vbTab))
+        Dim d = OpenDlog(path)
+        Assert.Equal({"31.5", "0"}, {d.txtCH1MaxTemp.Text, d.txtCH1MinTemp.Text})
     End Sub
 
     <Fact>
@@ -180,6 +215,9 @@ Public Class DownloadTests
     <InlineData(-3, 30, 0, 0, "2026-12-15 11:30:00")>
     <InlineData(5, 30, 8, 0, "2026-12-15 10:30:00")>
     <InlineData(0, 0, -5, 0, "2026-12-15 03:00:00")>
+    <InlineData(8, 0, -3, 30, "2026-12-14 20:30:00")>
+    <InlineData(5, 30, -3, 30, "2026-12-14 23:00:00")>
+    <InlineData(5, 0, 5, 30, "2026-12-15 08:30:00")>
     Sub DestinationTimeMovesFromLoggerZoneToComputerZone(ByVal loggerH As Integer, ByVal loggerM As Integer, ByVal sysH As Integer, ByVal sysM As Integer, ByVal destination As String)
         DownloadSetting = New SettingData With {.iYear = 26, .iMon = 12, .iDay = 15, .iHour = 8, .iTimeZoneH = loggerH, .iTimeZoneM = loggerM}
         SysTimeZoneH = sysH

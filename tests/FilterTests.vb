@@ -33,4 +33,30 @@ Public Class FilterTests
         Assert.Equal(samples, String.Join(",", d.dgvDownload.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value)))
         Assert.Equal("Destination GMT+08:00", d.dgvDownload.Columns(2).HeaderText)
     End Sub
+
+    ''' <summary>A point in a sample box is taken out; a lone minus in a temperature box is put back on leaving it.</summary>
+    <Fact>
+    Sub BoxesKeepNoTextThatIsNoNumber()
+        Dim d = DownloadTests.OpenDlog(DownloadTests.WriteDlog())
+        d.tabDownload.SelectedIndex = 2
+        Dim shown As String() = Nothing
+        Dim failure As Exception = Nothing
+        ClickWhenShown(Of Global.SelmeZo.Filter)(
+            Function(f)
+                Try
+                    f.txtSampleT.Text = "."
+                    RaiseLeave(f.txtSampleT)
+                    f.rbTempRange.Checked = True
+                    f.txtTempRangeL.Text = "-"
+                    RaiseLeave(f.txtTempRangeL)
+                Catch ex As Exception
+                    failure = ex
+                End Try
+                shown = {f.txtSampleT.Text, f.txtTempRangeL.Text}
+                Return f.btnCancle
+            End Function)
+        d.btnFilter.PerformClick()
+        Assert.Null(failure)
+        Assert.Equal({"8", "9.5"}, shown)
+    End Sub
 End Class

@@ -34,6 +34,39 @@ Public Class ProtocolTests
         End Using
     End Sub
 
+    <Fact>
+    Sub ACommandTheLoggerKeepsRefusingIsSentThreeTimesThenGivenUp()
+        Using link As New LoggerLink()
+            link.Open()
+            Dim sends = Function() As Integer
+                            SyncLock link.Log
+                                Return link.Log.Where(Function(l) l.StartsWith("77-")).Count()
+                            End SyncLock
+                        End Function
+            ' Were it sent without end, the port is closed after a few more sends, which ends the wait with 1.
+            Dim watchdog As New Timer With {.Interval = 50}
+            AddHandler watchdog.Tick, Sub() If sends() > 5 Then Forms.DataloggerMain.UartClose()
+            watchdog.Start()
+            Dim reply As Byte() = Nothing
+            Dim result = Forms.DataloggerMain.UartDeviceCmd({&H77}, reply)
+            watchdog.Dispose()
+            Assert.Equal(3, result)
+            PumpUntil(Function() sends() >= 3, 2)
+            Assert.Equal(3, sends())
+        End Using
+    End Sub
+
+    <Fact>
+    Sub GetDeviceSNPWReadsTheSerialNumberFromTheConnectedLoggersPage0()
+        Using link As New LoggerLink()
+            link.Open()
+            GetInSetting.bData_Page0 = New Byte(127) {}                         ' what an earlier logger left
+            Assert.Equal(0, GetDeviceSNPW())
+            Assert.Equal("SZ260417", GetInSetting.strSerialNo)
+            Assert.Equal("Cold_123", strLoggerPwd)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(New Byte() {&H0}, &HFF)>
     <InlineData(New Byte() {&H1, &H2}, &H2)>

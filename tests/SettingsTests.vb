@@ -126,19 +126,108 @@ Public Class SettingsTests
     <InlineData("8", "71", "10", "Min alarm value out of range")>
     <InlineData("2", "8", "10", "Max alarm value can not less than Min alarm value")>
     <InlineData("8", "2", "0", "Sample of number value is invalid")>
-    Sub SaveRefusesWrongAlarmsAndSampleCountsWithTheCodesMessage(ByVal high As String, ByVal low As String, ByVal samples As String, ByVal message As String)
-        Using link As New LoggerLink(ManualStartMemory())
+    <InlineData("8", "2", "10", "Please give alarm value", "")>
+    Sub SaveRefusesWrongAlarmsAndSampleCountsWithTheCodesMessage(ByVal high As String, ByVal low As String, ByVal samples As String, ByVal message As String, Optional ByVal ch2High As String = Nothing)
+        Dim memory = ManualStartMemory()
+        If ch2High IsNot Nothing Then LoggerLink.Patch(memory, 0, 8, "01") ' product mode 1 has a channel 2
+        Using link As New LoggerLink(memory)
             link.Connect()
             ClickAfterLoad(Forms.Settings, Function(s)
                                                s.txtCh1Max.Text = high
                                                s.txtCh1Min.Text = low
                                                s.txtSampleLog.Text = samples
+                                               If ch2High IsNot Nothing Then s.txtCh2Max.Text = ch2High
                                                s.btnSave.PerformClick()
                                                Return s.btnClose
                                            End Function)
             Forms.DataloggerMain.MI3Strip1.PerformClick()
             Assert.Equal(message, link.Messages.First())
             Assert.DoesNotContain(link.Log, Function(l) l.StartsWith("23-"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub TypedNamesAndAlarmsAreCheckedWithTheCodesMessages()
+        Using link As New LoggerLink()
+            link.Connect()
+            Dim shown As String() = Nothing
+            Dim failure As Exception = Nothing
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                               Try
+                                                   s.txtLoggerID.Text = "Bay_07/A,B"
+                                                   s.txtCh1Min.Text = "-x"
+                                                   RaiseLeave(s.txtCh1Min)
+                                                   s.txtCh1Max.Text = "-5"                  ' below the minimum alarm, now 0
+                                                   RaiseLeave(s.txtCh1Max)
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                               shown = {s.txtLoggerID.Text, s.txtCh1Min.Text, s.txtCh1Max.Text}
+                                               Return s.btnClose
+                                           End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Null(failure)
+            Assert.Equal({"Bay_07AB", "0", "70"}, shown)
+            Assert.Equal({"Invalid character", "Please key in correct number", "Maximum alarm over range"}, link.Messages.Take(3))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ALoggerThatStopsAnsweringClosesSettingsWithOneMessage()
+        Using link As New LoggerLink()
+            link.Connect()
+            Forms.DataloggerMain.UartClose()
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Equal({"Connection error"}, link.Messages)
+            Assert.False(G.ComEnable)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ADelayedStartShowsItsEndFromTheDelayTime()
+        Dim memory = LoggerLink.Sample()
+        LoggerLink.Patch(memory, 1, 1, "01")                                 ' delay start
+        Using link As New LoggerLink(memory)
+            link.Connect()
+            Dim shown As String() = Nothing
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                               ' End At 10000 samples at 5 min: the last comes 9999 intervals after the start.
+                                               shown = {s.txtEdDateTime.Text, Format(s.dtpDelayTime.Value.AddMinutes(5 * 9999), "yyyy-MM-dd HH:mm:ss")}
+                                               Return s.btnClose
+                                           End Function)
+            Forms.DataloggerMain.MI3Strip1.PerformClick()
+            Assert.Equal(shown(1), shown(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub CheckAsksAgainWhenTheReplyIsNoReading()
+        Using link As New LoggerLink()
+            link.Connect()
+            Dim main = Forms.DataloggerMain
+            Dim port = main.UART
+            Dim shown As String = Nothing
+            Dim failure As Exception = Nothing
+            ' Were the reply never asked for again, taking the port away ends the loop with an exception.
+            Dim watchdog As New Timer With {.Interval = 10000}
+            AddHandler watchdog.Tick, Sub() main.UART = Nothing
+            ClickAfterLoad(Forms.Settings, Function(s)
+                                               File.WriteAllBytes(Path.Combine(link.Folder, "DEV3"), {&H41, &H41, &H41, &H41}) ' line noise ahead of the reply
+                                               watchdog.Start()
+                                               Try
+                                                   s.tabSetting.SelectedIndex = 2
+                                                   s.btnCheck.PerformClick()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                               watchdog.Dispose()
+                                               main.UART = port
+                                               shown = s.Label9.Text
+                                               Return s.btnClose
+                                           End Function)
+            main.MI3Strip1.PerformClick()
+            Assert.Null(failure)
+            Assert.Equal("4.7 C", shown)
         End Using
     End Sub
 

@@ -50,4 +50,9 @@ Module TestSetup
                                End Sub
         timer.Start()
     End Sub
+
+    ''' <summary>Raises a control's Leave event, as moving the focus away from it does.</summary>
+    Sub RaiseLeave(ByVal control As Control)
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
 End Module
