@@ -64,7 +64,7 @@ Public Class Connect
 
             ' Only ports whose registry value name contains "\Device\Silabser" are kept. The value
             ' data is the port name, such as "COM3".
-            If TypeOf (objRegistryKey.GetValue(strValueName)) Is String AndAlso strValueName.Contains("\Device\Silabser") Then
+            If TypeOf (objRegistryKey.GetValue(strValueName)) Is String AndAlso strValueName.Contains(GlobalVar.CP210xDeviceName) Then
                 arrResult(nValueIndex) = objRegistryKey.GetValue(strValueName)
                 nValueIndex = nValueIndex + 1
             End If

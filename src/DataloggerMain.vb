@@ -79,7 +79,7 @@ Public Class DataloggerMain
         ReCnt = 0
         ' Appends the checksum once, before the ReTransmit label, so a resend does not add a
         ' second checksum. inbuffer grows by one byte, so buflen is read again.
-        CheckSum(0, inbuffer)
+        CheckSum(PC2Device, inbuffer)
         buflen = inbuffer.Length
 
 ReTransmit:

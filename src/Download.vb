@@ -351,7 +351,7 @@ Public Class Download
                     Me.Close()
                     Return
                 End If
-            Loop Until (Addressbyte.Length = 128)
+            Loop Until (Addressbyte.Length = GlobalVar.PageSize128)
             GlobalVar.ProcessPagedata(Addressbyte, Pagedata)
             For i = 0 To (Pagedata1.Length - 1)
                 Pagedata1(i) = Pagedata(i + LastPageData.Length)
@@ -388,7 +388,7 @@ Public Class Download
                         Me.Close()
                         Exit Sub
                     End If
-                Loop Until (Addressbyte.Length = 128)
+                Loop Until (Addressbyte.Length = GlobalVar.PageSize128)
                 GlobalVar.GetPageAddress(Addressbyte, PageAdrFile, LpDataNumFile)
                 GlobalVar.ProcessPagedata(Addressbyte, Pagedata)
                 RecordPageStPoint = LinesOfData
@@ -679,11 +679,11 @@ Public Class Download
 
         txtCH1Name.Text = GlobalVar.DownloadSetting.strChannelName_1                    'GlobalVar.DownloadSetting.strChannelName_1 = Channel Name
         If GlobalVar.DownloadSetting.bTemperatureUnit = 0 Then                          'GlobalVar.DownloadSetting.bTemperatureUnit = Unit of Temperature
-            StartMode = "C"
+            StartMode = strTempC
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 1 Then
-            StartMode = "F"
+            StartMode = strTempF
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 2 Then
-            StartMode = "K"
+            StartMode = strTempK
         End If
         txtCH1TempUnit.Text = StartMode                                                 'Condition to display the Unit of Temperature
 
@@ -731,11 +731,11 @@ Public Class Download
         Filterunit = ""
         AlarmT1 = Nothing
         If GlobalVar.DownloadSetting.bTemperatureUnit = 0 Then                                      '*** Temp ***
-            Filterunit = "C"
+            Filterunit = strTempC
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 1 Then
-            Filterunit = "F"
+            Filterunit = strTempF
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 2 Then
-            Filterunit = "K"
+            Filterunit = strTempK
         End If
 
         ' With both alarms on and equal limits, the high alarm uses a strict > so a sample exactly
@@ -1111,11 +1111,11 @@ Public Class Download
         Pesgo1.PeString.XAxisLabel = "Destination Time (" & StrTempTimeZone & ")"
         Pesgo1.PeString.SubTitle = "Datalogger S/N: " & GlobalVar.DownloadSetting.strSerialNo & "  ID: " & GlobalVar.DownloadSetting.strLoggerID
         If GlobalVar.DownloadSetting.bTemperatureUnit = 0 Then
-            StrTempTimeZone = "C"
+            StrTempTimeZone = strTempC
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 1 Then
-            StrTempTimeZone = "F"
+            StrTempTimeZone = strTempF
         ElseIf GlobalVar.DownloadSetting.bTemperatureUnit = 2 Then
-            StrTempTimeZone = "K"
+            StrTempTimeZone = strTempK
         End If
         Pesgo1.PeString.YAxisLabel = "Temperature (" & StrTempTimeZone & ")"
 
@@ -1340,11 +1340,11 @@ Public Class Download
                     Dim CILW As String = ".#"
                     Dim LwValue As Single = 0.0
                     If iFilterTempUnit = 0 Then
-                        Tempunit = "C"
+                        Tempunit = strTempC
                     ElseIf iFilterTempUnit = 1 Then
-                        Tempunit = "F"
+                        Tempunit = strTempF
                     ElseIf iFilterTempUnit = 2 Then
-                        Tempunit = "K"
+                        Tempunit = strTempK
                     End If
                     ' A bound of zero is written with CInt. Other bounds use ".#", which has no
                     ' required digit.

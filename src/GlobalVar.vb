@@ -938,7 +938,7 @@ Module GlobalVar
         If Not &H40 = outputArray(0) Then
             Return False
         End If
-        If Not (DataloggerMain.CheckSum(1, outputArray)) Then
+        If Not (DataloggerMain.CheckSum(Device2PC, outputArray)) Then
             Return False
         End If
 
@@ -959,7 +959,7 @@ Module GlobalVar
                 Return False
             End If
 
-            If Not (DataloggerMain.CheckSum(1, outputArray)) Then
+            If Not (DataloggerMain.CheckSum(Device2PC, outputArray)) Then
                 Continue Do
             Else : Exit Do
             End If
@@ -1094,7 +1094,7 @@ Module GlobalVar
             ElseIf descret = 2 Then
                 Continue Do
             End If
-            If DataloggerMain.CheckSum(1, outputArray) Then
+            If DataloggerMain.CheckSum(Device2PC, outputArray) Then
                 ' The payload drops the leading echo byte and the trailing byte of the reply. New
                 ' Byte(Length - 3) holds Length - 2 elements, so a 130-byte reply yields a
                 ' 128-byte page.

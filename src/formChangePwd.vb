@@ -88,14 +88,14 @@ Public Class formChangePwd
         Else
             iCheck = CheckText(txtOldPwd.Text)
             If iCheck = 1 Then
-                strInf = "Space is not allowed"
+                strInf = SpaceIsNot
             ElseIf iCheck = 2 Then
-                strInf = "Passwords must have at least 4 characters [uppercase letters (A-Z), lowercase letters (a-z), numbers (0-9), and symbols ( _ ) can be used]"
+                strInf = NotAvailable
             ElseIf (iPwdLen = strLoggerPwd.Length) Then
                 Dim temp As String = txtOldPwd.Text
                 txtOldPwd.Text = temp
                 If (txtOldPwd.Text <> strLoggerPwd) Then
-                    strInf = "Wrong Password"
+                    strInf = NotOldPwd
                 Else
                     strInf = Nothing
                     bConfirm = 1
@@ -108,7 +108,7 @@ Public Class formChangePwd
                     End If
                 End If
             Else
-                strInf = "Wrong Password"
+                strInf = NotOldPwd
             End If
         End If
 
@@ -129,11 +129,11 @@ Public Class formChangePwd
         Else
             iCheck = CheckText(txtNewPwd.Text)
             If iCheck = 1 Then
-                strInf = "Space is not allowed"
+                strInf = SpaceIsNot
             ElseIf iCheck = 2 Then
-                strInf = "Passwords must have at least 4 characters [uppercase letters (A-Z), lowercase letters (a-z), numbers (0-9), and symbols ( _ ) can be used]"
+                strInf = NotAvailable
             ElseIf (iPwdLen > 0 And iPwdLen < 4) Then
-                strInf = "Passwords must have at least 4 characters [uppercase letters (A-Z), lowercase letters (a-z), numbers (0-9), and symbols ( _ ) can be used]"
+                strInf = within4_8char
             Else
                 Dim temp As String = txtNewPwd.Text
                 txtNewPwd.Text = temp
@@ -165,16 +165,16 @@ Public Class formChangePwd
         Else
             iCheck = CheckText(txtRtNewPwd.Text)
             If iCheck = 1 Then
-                strInf = "Space is not allowed"
+                strInf = SpaceIsNot
             ElseIf iCheck = 2 Then
-                strInf = "Passwords must have at least 4 characters [uppercase letters (A-Z), lowercase letters (a-z), numbers (0-9), and symbols ( _ ) can be used]"
+                strInf = NotAvailable
             Else
                 Dim temp As String = txtRtNewPwd.Text
                 txtRtNewPwd.Text = temp
                 ' Entries of different length count as a mismatch without comparing the text.
                 If (txtRtNewPwd.TextLength = txtNewPwd.TextLength) Then
                     If (txtRtNewPwd.Text <> txtNewPwd.Text) Then
-                        strInf = "New password does not match"
+                        strInf = NewPwdNotMatch
                     Else
                         strInf = Nothing
                         If (bConfirm = 1) Then
@@ -182,7 +182,7 @@ Public Class formChangePwd
                         End If
                     End If
                 Else
-                    strInf = "New password does not match"
+                    strInf = NewPwdNotMatch
                 End If
             End If
         End If
