@@ -54,7 +54,6 @@ Public Class Connect
         End If
 
         Dim arrResult As String()
-        arrResult = Nothing
         ReDim arrResult(nValueCount - 1)
 
         nValueIndex = 0

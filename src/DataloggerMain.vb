@@ -74,8 +74,6 @@ Public Class DataloggerMain
         Dim RxCnt As Integer
         Dim ReCnt As Integer
         Dim inputbuf() As Byte
-        RngCnt = 0
-        TrgCnt = 0
         ReCnt = 0
         ' Appends the checksum once, before the ReTransmit label, so a resend does not add a
         ' second checksum. inbuffer grows by one byte, so buflen is read again.
@@ -182,7 +180,6 @@ ReTransmit:
             ' The array is passed ByRef, so the caller's array gains the extra byte.
             ReDim Preserve buffer(0 To buflen)
             buffer(buflen) = Sum And &HFF
-            buflen = buflen + 1
         Else
             For Cnt = 0 To buflen - 2
                 Sum = Sum + buffer(Cnt)
@@ -199,12 +196,10 @@ ReTransmit:
     End Function
     Function UartOpen(ByVal decnum As String) As Boolean
 
-        Dim connectCom As String = decnum
-
         ' Any open port is closed first so PortName can be changed.
         UartClose()
 
-        UART.PortName = connectCom
+        UART.PortName = decnum
         UART.BaudRate = 19200
         UART.DataBits = 8
         UART.StopBits = IO.Ports.StopBits.One

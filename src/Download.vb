@@ -275,8 +275,6 @@ Public Class Download
             Progresspercent = (((RecordPoint + 1) * 10) / GlobalVar.RealPoint)
             pbarProcess.Value = (Progresspercent)
         Next RecordPoint
-        Dim DataTablecolumnCalcu As Integer
-        DataTablecolumnCalcu = GlobalVar.DownloadSetting.bTemperatureUnit + 3            'Temperature unit; column 3 means temperature column, Eg. If origin data is C, column (3+0) = column 3 = Temperature C, if origin data is K, column (3+2) = column5 = Temperature K
         Pagedata = {}
         LinesOfData = 0
         RecordPoint = 0
@@ -868,7 +866,6 @@ Public Class Download
         If chkbCH1MaxAlarm.Checked = True Or chkbCH1MinAlarm.Checked = True Then                  'Total Duration of Alarm
             If (AlarmMax + AlarmMin) > 0 Then
                 AlarmT1 = Nothing
-                iTempVar1 = 0                                                                 'iTempVar1 is a count
                 If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then
                     AlarmT1 = AlarmT1.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (AlarmMax + AlarmMin))
                 ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
@@ -1365,8 +1362,6 @@ Public Class Download
                     TmpTable = GlobalVar.MainDataSet.DataTable1.Select(strSelect, strColumnSample)
                     If FilterEvent = 2 Then GlobalVar.MainDataSet.DataTable1.Columns(2).ColumnName = strOldDestin
                 End If
-                i = 0
-                j = 0
                 For i = 0 To (TmpTable.Length - 1)                                         'create new row
                     GlobalVar.MainDataSet.FilterTable.Rows.Add()
                     For j = 0 To 5
@@ -1649,7 +1644,6 @@ Public Class Download
         Dim Progresspercent As Integer
         Dim filereader As StreamReader
         Dim rowofdata() As String
-        Dim tmpDataTable As DataTable
         Dim TmpdataRow As DataRow
         Try
             filereader = New StreamReader(path)         'Set stream class to read the CSV file.
@@ -1658,9 +1652,7 @@ Public Class Download
             filereader.Dispose()                        '@String, Stop the readstream
             ' Splitting on LF and stripping CR accepts both LF and CRLF line ends.
             rowofdata = strline.Split(vbLf)
-            tmpDataTable = New DataTable
             RecordPoint = 0
-            strdata = ""
             strdata = rowofdata(0).Replace(CStr(vbCr), "")
             ' "Download time:," is 15 characters, so the text from character 16 on is the saved
             ' summary.
@@ -1838,11 +1830,10 @@ Public Class Download
         Dim strline As String
         Dim Progresspercent As Integer
         Dim filereader As StreamReader
-        Dim rowofdata() As String, tmpDataTable As DataTable
+        Dim rowofdata() As String
         Dim TmpdataRow As DataRow
         Dim tempDefinition() As String
         Dim strTempTitle As String
-        Dim strLoggerStamp As String
 
         Try
             filereader = New StreamReader(path)         'Set stream class to read dLog file.
@@ -1850,11 +1841,9 @@ Public Class Download
             filereader.Close()                          '@String, Close read the data
             filereader.Dispose()                        '@String, Stop the readstream
             rowofdata = strline.Split(vbLf)
-            tmpDataTable = New DataTable
             SplitString2 = rowofdata(3).Split(",")
             RecordPoint = 0
             CategoryityPoint = 0
-            strLoggerStamp = Nothing
 
             ' Splitting on LF leaves the CR of a CRLF line end, so it is taken off before comparing.
             strdata = rowofdata(0).Replace(CStr(vbCr), "")

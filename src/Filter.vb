@@ -374,7 +374,6 @@ Public Class Filter
             text = Nothing
             Return True
         End If
-        Dim SourceText = text
         Dim Err As Integer = 0
         Dim ErrN As Integer = 0
         Dim ErrP As Integer = 0
@@ -415,7 +414,6 @@ Public Class Filter
             chtaction = True
         End If
 
-        text = SourceText
         Return chtaction
     End Function
 
@@ -431,7 +429,6 @@ Public Class Filter
             Return True
         End If
         Dim SourceText = text
-        Dim Err As Integer = 0
         Dim chtaction As Boolean = False
         Dim cht As UShort = 0
         For i As Integer = 1 To text.Length
@@ -439,7 +436,6 @@ Public Class Filter
             If (cht >= 48 And cht <= 57) = False Then
                 chtaction = True
                 SourceText = text.Remove(i - 1, 1)
-                Err = Err + 1
             End If
         Next
         text = SourceText
@@ -452,8 +448,6 @@ Public Class Filter
     Public Function TextFloatNum(ByRef text As String) As Boolean
         If text.Length = 0 Then Return True
         Dim SourceText = text
-        Dim Err As Integer = 0
-        Dim ErrP As Integer = 0
         Dim chtaction As Boolean = False
         Dim cht As UShort = 0
         For i As Integer = 1 To text.Length
@@ -462,7 +456,6 @@ Public Class Filter
                 If cht <> 46 Then
                     chtaction = True
                     SourceText = text.Remove(i - 1, 1)
-                    Err = Err + 1
                 End If
             End If
         Next

@@ -173,12 +173,8 @@ Module GlobalVar
         End If
 
         Dim descret As Integer
-        Dim sourceLength As Integer
         Dim inbufArray As Byte() = buf
-        Dim outBuf As Byte() = New Byte() {}
 
-
-        sourceLength = 0
         descret = ReadPage(2, inbufArray)
         If descret <> 0 Then
             MsgBox("Connection error")
@@ -192,7 +188,7 @@ Module GlobalVar
     Public Sub GetPageAddress(ByVal buf As Byte(), ByRef page As UInteger, ByRef num As Integer)
 
         Dim tHex As UShort() = New UShort() {buf(0), buf(1), buf(2)}
-        page = (CUInt(tHex(2)) << 16 And &HFF0000) Or CType(tHex(1) << 8 And &HFF00, UShort) Or (tHex(0) And &HFF)
+        page = (CUInt(tHex(2)) << 16 And &HFF0000) Or (tHex(1) << 8 And &HFF00) Or (tHex(0) And &HFF)
         ' Bytes 0 to 2 give the page number, low byte first. Byte 3 is the reading count in that
         ' page.
         num = buf(3)
@@ -204,7 +200,6 @@ Module GlobalVar
         number = inbuf(3)
 
         Dim StoredSource As Short() = New Short() {}
-        i = 0
         ' Byte 3 is the reading count. A count of 0 gives empty arrays, and the loops do not run.
         ' inbuf must hold at least 4 + 2 * count bytes.
         ReDim StoredSource(0 To number * 2 - 1)
@@ -217,7 +212,7 @@ Module GlobalVar
         For i = 0 To number - 1
             ' Readings are two bytes each, low byte first, and start at byte 4. They are BCD in
             ' tenths of a degree: 0x45, 0x02 gives 0x0245, then 245, then 24.5.
-            result(i) = (CType(StoredSource(i * 2) And &HFF, Int32) Or CType(StoredSource(i * 2 + 1) << 8 And &HFF00, Int32))
+            result(i) = (StoredSource(i * 2) And &HFF) Or (StoredSource(i * 2 + 1) << 8 And &HFF00)
         Next
 
         ReDim outbuf(0 To number - 1)
@@ -242,7 +237,6 @@ Module GlobalVar
         Dim r As Integer()
         number = inbuf(3)
 
-        i = 0
         ' All 62 words in bytes 4..127 are decoded, so inbuf must hold at least 128 bytes. Only
         ' the first inbuf(3) words are kept.
         ReDim sr(0 To 123)
@@ -251,7 +245,7 @@ Module GlobalVar
         Next
         r = New Integer(0 To 61) {}        ' 0-61 --- 122/2 =61
         For i = 0 To 61
-            r(i) = CType(sr(i * 2) And &HFF, UShort) Or CType(sr(i * 2 + 1) << 8 And &HFF00, Int32)
+            r(i) = (sr(i * 2) And &HFF) Or (sr(i * 2 + 1) << 8 And &HFF00)
         Next
         ReDim Upperbuf(0 To number - 1)
         For i = 0 To 61
@@ -430,8 +424,8 @@ Module GlobalVar
     End Sub
 
     Public Sub SetDelayTime()
-        GlobalVar.SetOutSetting.bData_Page1(79) = CType(GlobalVar.SetOutSetting.sDelayHour >> 8 And &HFF, Byte)
-        GlobalVar.SetOutSetting.bData_Page1(78) = CType(GlobalVar.SetOutSetting.sDelayHour And &HFF, Byte)
+        GlobalVar.SetOutSetting.bData_Page1(79) = GlobalVar.SetOutSetting.sDelayHour >> 8 And &HFF
+        GlobalVar.SetOutSetting.bData_Page1(78) = GlobalVar.SetOutSetting.sDelayHour And &HFF
         GlobalVar.SetOutSetting.bData_Page1(77) = GlobalVar.SetOutSetting.bDelayMinute
         GlobalVar.SetOutSetting.bData_Page1(76) = GlobalVar.SetOutSetting.bDelaySecond
     End Sub
@@ -614,7 +608,6 @@ Module GlobalVar
 
     Public Function SetChAlarm(ByVal ChNum) As Boolean
         Dim channelIndex As Integer
-        Dim index As Integer = 0
         channelIndex = 0
         Dim _usTemp As Short = 0
 
@@ -742,7 +735,7 @@ Module GlobalVar
     ''' assigned.
     ''' </summary>
     Public Function wHexToDecInt(ByVal wHex As ULong, ByRef intDec As Integer) As Boolean
-        wHex = CType(wHex And &HFFFF, ULong)
+        wHex = wHex And &HFFFF
         Dim i As Integer
         Dim ultemp As ULong = wHex
         i = 0
@@ -764,7 +757,7 @@ Module GlobalVar
     Public Function bHexToDecInt(ByVal wHex As UInt16, ByRef intDec As Integer) As Boolean
         Dim ultemp As UInt16
         Dim i As Integer
-        ultemp = CType(wHex And &HFF, UInt16)
+        ultemp = wHex And &HFF
 
         For i = 0 To 1
             If (((ultemp >> 0 >> (i * 4)) And &HF)) >= 10 Then
@@ -893,7 +886,6 @@ Module GlobalVar
 
     Public Sub SetLoggerID()
         Dim index As Integer = 0
-        Dim bytetemp(0 To 15) As Byte
         For index = 0 To 15
             ' strLoggerID must not be Nothing. Names are cut to 16 bytes and zero-padded.
             If index < SetOutSetting.strLoggerID.Length Then
@@ -919,7 +911,6 @@ Module GlobalVar
 
     Public Sub SetSerialNo()
         Dim index As Integer = 0
-        Dim bytetemp(0 To Len(SetOutSetting.strSerialNo) - 1) As Byte
         For index = 0 To Len(SetOutSetting.strSerialNo) - 1
             GlobalVar.SetOutSetting.bData_Page0(index) = Asc(Mid(SetOutSetting.strSerialNo, index + 1, index + 1))
         Next
@@ -1072,8 +1063,8 @@ Module GlobalVar
     End Function
 
     Public Function ReadPage(ByVal page As UShort, ByRef outbuf As Byte()) As Integer
-        Dim pageAddress1 As Byte = CType((page And &HFF), Byte)
-        Dim pageAddress2 As Byte = CType(((page And &HFF00) >> 8), Byte)
+        Dim pageAddress1 As Byte = page And &HFF
+        Dim pageAddress2 As Byte = (page And &HFF00) >> 8
 
         ' The read command is 0x43 followed by the page number, low byte first.
         Dim inputArray As Byte() = New Byte() {&H43, pageAddress1, pageAddress2}
@@ -1099,7 +1090,6 @@ Module GlobalVar
                 ' Byte(Length - 3) holds Length - 2 elements, so a 130-byte reply yields a
                 ' 128-byte page.
                 pageData = New Byte(outputArray.Length - 3) {}
-                index = 0
                 For index = 0 To outputArray.Length - 3
                     pageData(index) = outputArray(index + 1)
                 Next

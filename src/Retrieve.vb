@@ -150,9 +150,9 @@ Public Class Retrieve
         ' Widening to UShort is required because a Byte shifted left by 8 has its shift count
         ' masked to 0 and would keep its value unchanged.
         Dim _ByteArray(2) As UShort
-        _ByteArray(0) = CType(ByteArray(0), UInt16)
-        _ByteArray(1) = CType(ByteArray(1), UInt16)
-        _ByteArray(2) = CType(ByteArray(2), UInt16)
+        _ByteArray(0) = ByteArray(0)
+        _ByteArray(1) = ByteArray(1)
+        _ByteArray(2) = ByteArray(2)
 
         ' Byte 0 is the lowest part, byte 1 sits above it and byte 2 above that; for example bytes
         ' 0x10 and 0x02 give 0x0210, which is 528.

@@ -58,7 +58,6 @@ Public Class Settings
                             End If
                         End If
                     End If
-                    Dim SInterval As String = cbSampleInterval.Items(cbSampleInterval.SelectedIndex).ToString  'sample interval
                 End If
             End If
         End If
@@ -679,8 +678,8 @@ PassData:
         If blinit = False Then Exit Sub
         If cbModeRec.SelectedIndex = 2 Then   'log for sample
             If txtSampleLog.TextLength <> 0 Then
-                Dim strTmp, strLog As String
-                Dim I, J As Integer : I = 0 : J = 0 : strLog = nothing
+                Dim strTmp As String
+                Dim I, J As Integer : I = 0 : J = 0
                 Dim iNumOfEndAt As Integer
                 strTmp = txtSampleLog.Text
                 For J = 1 To txtSampleLog.TextLength
@@ -713,7 +712,7 @@ PassData:
         ReflashEndTimeText()
     End Sub
     Sub ReflashEndTimeText()
-        Dim NowDateTime, EndDateTime As DateTime
+        Dim NowDateTime As DateTime
         Dim IntervalSec As Integer = 0
         Dim DiffTime As TimeSpan
 
@@ -739,13 +738,8 @@ PassData:
                     NumOfSample = 1
                 End If
                 NowDateTime = NowDateTime.AddSeconds(IntervalSec * (NumOfSample - 1))
-                EndDateTime = EndDateTime.AddSeconds(IntervalSec * (NumOfSample - 1))
-                If NumOfSample = 0 Then
-                    NumOfSample = 1
-                End If
             Else
                 NowDateTime = NowDateTime.AddSeconds(IntervalSec * 61999)
-                EndDateTime = EndDateTime.AddSeconds(IntervalSec * 61999)
 
             End If
 
@@ -763,13 +757,8 @@ PassData:
                     NumOfSample = 1
                 End If
                 NowDateTime = NowDateTime.AddMinutes(IntervalSec * (NumOfSample - 1))
-                EndDateTime = EndDateTime.AddMinutes(IntervalSec * (NumOfSample - 1))
-                If NumOfSample = 1 Then
-                    NumOfSample = 0
-                End If
             Else
                 NowDateTime = NowDateTime.AddMinutes(IntervalSec * 61999)
-                EndDateTime = EndDateTime.AddMinutes(IntervalSec * 61999)
 
             End If
 
@@ -803,12 +792,10 @@ PassData:
     End Sub
     Private Sub SettingTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingTimer.Tick
         Dim NowDateTime As DateTime
-        Dim TimeSpanLog As TimeSpan
         If blinit = False Then Exit Sub
         NowDateTime = Now()
         DaylightCHK(NowDateTime)
         labCurDateTime.Text = Format(NowDateTime, "yyyy-MM-dd  HH:mm:ss")
-        TimeSpanLog = NowDateTime - dtpDelayTime.Value
         If NowDateTime > dtpDelayTime.Value Then
             dtpDelayTime.Value = NowDateTime.AddMinutes(1)
         End If

@@ -9,12 +9,6 @@ Public Class Verify
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
-        Dim i As Integer = 0
-        Dim ss As String
-        Dim jj As Byte = 0
-
-        ss = txtPwd.Text
-
         ' On a mismatch the dialog stays open and ComEnable keeps its previous value.
         If strLoggerPwd = txtPwd.Text Then
             ComEnable = True

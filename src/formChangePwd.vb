@@ -54,7 +54,6 @@ Public Class formChangePwd
         End If
 
         Dim i As Integer
-        Dim PwdOkFlag As UInt16 = 0
 
         For i = 1 To text.Length
             If (Asc(Mid(text, i, i)) = Asc(" ")) Then
