@@ -1,7 +1,7 @@
 Public Class DataloggerMain
     Dim WaitCnt As Integer = 0
     Dim DelayTimer As Integer = 0
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DataloggerMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.BackgroundImageLayout = Windows.Forms.ImageLayout.Stretch
         If ComEnable = True Then
             StripMenuEnable()

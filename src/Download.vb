@@ -505,13 +505,13 @@ Public Class Download
         Dim Filterunit As String
         Dim TmpSystem As String
         Dim TmpDestinDT As DateTime
-        Dim iTempVar1 As Integer, iTempVar2 As Integer
+        Dim iDurationPointMin As Integer, iDurationPointSec As Integer
         Dim AlarmDate As Date
         Dim AlarmT1 As DateTime
         Dim AlarmT2 As TimeSpan
         Dim strAvgTemp As String, strMxTemp As String, strMnTemp As String
         Dim StDateTime1 As DateTime
-        Dim iTempVar3 As Integer
+        Dim iIntervalCount As Integer
         Dim RecordPoint As Integer
         Dim strTempStamp As String
         Dim strTempTimeZoneSig As String
@@ -545,19 +545,19 @@ Public Class Download
         txtSTOri.Text = Format(OriginDT, "yyyy-MM-dd HH:mm:ss") & "    " & strTempTimeZoneSig
         txtSTDes.Text = Format(DestinDT, "yyyy-MM-dd HH:mm:ss") & "    " & TmpSystem
 
-        iTempVar3 = 0
+        iIntervalCount = 0
         If GlobalVar.RealPoint = 0 Then
-            iTempVar3 = 0
+            iIntervalCount = 0
         Else
             ' End time = start + (samples - 1) intervals, so 125 samples at 1 min end 124 min
             ' after the first. Zero samples end at the start.
-            iTempVar3 = GlobalVar.RealPoint - 1                 'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
+            iIntervalCount = GlobalVar.RealPoint - 1                 'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
         End If
 
         If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then                             'GlobalVar.DownloadSetting.iIntervalMin = Sample period
-            EndDateTime = OriginDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar3))  'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
+            EndDateTime = OriginDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iIntervalCount))  'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
         ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
-            EndDateTime = OriginDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar3))
+            EndDateTime = OriginDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iIntervalCount))
         End If
 
         If GlobalVar.DownloadSetting.bModeOfRec = 1 Then                                'GlobalVar.DownloadSetting.bModeOfRec = Operating mode of recording
@@ -568,15 +568,15 @@ Public Class Download
                 Dim dtTempDestinTime As DateTime
                 dtTempOriginTime = Nothing
                 dtTempDestinTime = Nothing
-                iTempVar3 = (GlobalVar.TotalPoint - 1)
+                iIntervalCount = (GlobalVar.TotalPoint - 1)
                 dtTempOriginTime = OriginDT
                 dtTempDestinTime = DestinDT
                 If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then                             'GlobalVar.DownloadSetting.iIntervalMin = Sample period
-                    dtTempOriginTime = dtTempOriginTime.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar3))  'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
-                    dtTempDestinTime = dtTempDestinTime.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar3))
+                    dtTempOriginTime = dtTempOriginTime.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iIntervalCount))  'To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)
+                    dtTempDestinTime = dtTempDestinTime.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iIntervalCount))
                 ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
-                    dtTempOriginTime = dtTempOriginTime.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar3))
-                    dtTempDestinTime = dtTempDestinTime.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar3))
+                    dtTempOriginTime = dtTempOriginTime.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iIntervalCount))
+                    dtTempDestinTime = dtTempDestinTime.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iIntervalCount))
                 End If
                 txtEDOri.Text = Format(dtTempOriginTime, "yyyy-MM-dd HH:mm:ss") & "    " & strTempTimeZoneSig 'value from Datalogger hardware
                 txtEDDes.Text = Format(dtTempDestinTime, "yyyy-MM-dd HH:mm:ss") & "    " & TmpSystem
@@ -584,18 +584,18 @@ Public Class Download
                 ' txtEDOri must be set before EndDateTime is recomputed from DestinDT below.
                 txtEDOri.Text = Format(EndDateTime, "yyyy-MM-dd HH:mm:ss") & "    " & strTempTimeZoneSig 'value from Datalogger hardware, EndDateTime was declared at above) The format of time display
                 If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then                             'GlobalVar.DownloadSetting.iIntervalMin = Sample period
-                    EndDateTime = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar3))  'To add time on original date time to "To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)"
+                    EndDateTime = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iIntervalCount))  'To add time on original date time to "To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)"
                 ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
-                    EndDateTime = DestinDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar3))
+                    EndDateTime = DestinDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iIntervalCount))
                 End If
                 txtEDDes.Text = Format(EndDateTime, "yyyy-MM-dd HH:mm:ss") & "    " & TmpSystem 'EndDateTime was declared at above) The format of time display
             End If
         Else
             txtEDOri.Text = Format(EndDateTime, "yyyy-MM-dd HH:mm:ss") & "    " & strTempTimeZoneSig 'value from Datalogger hardware, EndDateTime was declared at above) The format of time display
             If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then                             'GlobalVar.DownloadSetting.iIntervalMin = Sample period
-                EndDateTime = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar3))  'To add time on original date time to "To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)"
+                EndDateTime = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iIntervalCount))  'To add time on original date time to "To minus 1 because Ex: start from 1, but sample range only 1~1, so need  start time + (125-1)"
             ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
-                EndDateTime = DestinDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar3))
+                EndDateTime = DestinDT.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iIntervalCount))
             End If
             txtEDDes.Text = Format(EndDateTime, "yyyy-MM-dd HH:mm:ss") & "    " & TmpSystem 'EndDateTime was declared at above) The format of time display
         End If
@@ -609,11 +609,11 @@ Public Class Download
         ' sample total, duration, graph points and filter bounds.
         GlobalVar.RealPoint = CInt(GlobalVar.MainDataSet.DataTable1.Compute("Count(C)", ""))
         If GlobalVar.DownloadSetting.bModeOfRec = 1 Then                                'GlobalVar.DownloadSetting.bModeOfRec = Operating mode of recording
-            iTempVar3 = GlobalVar.RealPoint
+            iIntervalCount = GlobalVar.RealPoint
             If (GlobalVar.TotalPoint) > ((GlobalVar.DownloadSetting.iPageNum * 124) / 2) Then
-                iTempVar3 = GlobalVar.RealPoint
+                iIntervalCount = GlobalVar.RealPoint
             End If
-            txtTotalNum.Text = iTempVar3
+            txtTotalNum.Text = iIntervalCount
         Else
             txtTotalNum.Text = GlobalVar.RealPoint
         End If
@@ -623,29 +623,29 @@ Public Class Download
         ' has 31 days, and 124 min shows as "02:04:00".
         CalculateSampleInterval = Nothing
         If GlobalVar.DownloadSetting.iIntervalMin <> 0 Then
-            iTempVar1 = GlobalVar.RealPoint
+            iDurationPointMin = GlobalVar.RealPoint
             If GlobalVar.RealPoint = 0 Then
-                iTempVar1 = 1
+                iDurationPointMin = 1
             ElseIf GlobalVar.DownloadSetting.bModeOfRec = 1 Then                                'GlobalVar.DownloadSetting.bModeOfRec = Operating mode of recording
                 If (GlobalVar.TotalPoint) > ((GlobalVar.DownloadSetting.iPageNum * 124) / 2) Then
-                    iTempVar1 = GlobalVar.RealPoint
+                    iDurationPointMin = GlobalVar.RealPoint
                 End If
             Else
-                iTempVar1 = GlobalVar.RealPoint
+                iDurationPointMin = GlobalVar.RealPoint
             End If
-            CalculateSampleInterval = CalculateSampleInterval.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iTempVar1 - 1))    'counting the download time range.Eg. Sample start from 1, total 125 data, so 125-1=124(To minus 1 is because start from "1")
+            CalculateSampleInterval = CalculateSampleInterval.AddMinutes(GlobalVar.DownloadSetting.iIntervalMin * (iDurationPointMin - 1))    'counting the download time range.Eg. Sample start from 1, total 125 data, so 125-1=124(To minus 1 is because start from "1")
         ElseIf GlobalVar.DownloadSetting.iIntervalSec <> 0 Then
-            iTempVar2 = GlobalVar.RealPoint
+            iDurationPointSec = GlobalVar.RealPoint
             If GlobalVar.RealPoint = 0 Then
-                iTempVar2 = 1
+                iDurationPointSec = 1
             ElseIf GlobalVar.DownloadSetting.bModeOfRec = 1 Then                                'GlobalVar.DownloadSetting.bModeOfRec = Operating mode of recording
                 If (GlobalVar.TotalPoint) > ((GlobalVar.DownloadSetting.iPageNum * 124) / 2) Then
-                    iTempVar2 = GlobalVar.RealPoint
+                    iDurationPointSec = GlobalVar.RealPoint
                 End If
             Else
-                iTempVar2 = GlobalVar.RealPoint
+                iDurationPointSec = GlobalVar.RealPoint
             End If
-            CalculateSampleInterval = CalculateSampleInterval.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iTempVar2 - 1))
+            CalculateSampleInterval = CalculateSampleInterval.AddSeconds(GlobalVar.DownloadSetting.iIntervalSec * (iDurationPointSec - 1))
         End If
         If (CalculateSampleInterval.Year - 1) <> 0 Then
             txtLoggerDuration.Text = (CalculateSampleInterval.Year - 1) & " Year " & (CalculateSampleInterval.Month - 1) & " Month " & (CalculateSampleInterval.Day - 1) & " day" & Format(CalculateSampleInterval, " HH:mm:ss") 'Eg. Start from 1, total 125+1, (126-1)-31 -1 => Day minus 1 ( logger configuration, total duration, sampling peroid will show in Report )
@@ -1824,7 +1824,7 @@ Public Class Download
     ''' </summary>
     Public Function ReadDlog(ByVal path As String) As Boolean
         Dim RecordPoint As Integer, status As Integer
-        Dim CategoryityPoint As Integer
+        Dim DefinitionPoint As Integer
         Dim SplitString1() As String, strdata As String
         Dim SplitString2() As String
         Dim strline As String
@@ -1843,7 +1843,7 @@ Public Class Download
             rowofdata = strline.Split(vbLf)
             SplitString2 = rowofdata(3).Split(",")
             RecordPoint = 0
-            CategoryityPoint = 0
+            DefinitionPoint = 0
 
             ' Splitting on LF leaves the CR of a CRLF line end, so it is taken off before comparing.
             strdata = rowofdata(0).Replace(CStr(vbCr), "")
@@ -1884,7 +1884,7 @@ Public Class Download
                         ' line must start with "@", or the file is rejected.
                         If strdata = "End" Then             'The data reach to end of the record, the status increase, because the common will begin from "End"
                             status = 1
-                            CategoryityPoint = 0
+                            DefinitionPoint = 0
                         End If
                         If status = 0 Then                  'about line 2 to second last line
                             TmpdataRow = GlobalVar.MainDataSet.DataTable1.NewRow
@@ -1894,14 +1894,14 @@ Public Class Download
                             GlobalVar.MainDataSet.DataTable1.Rows.Add(TmpdataRow)
                         ElseIf status = 1 Then              'Lines after the "End" line
                             If strdata <> "End" Then
-                                tempDefinition(CategoryityPoint) = strdata     'Key char
-                                If Mid(tempDefinition(CategoryityPoint), 1, 1) <> "@" Then
+                                tempDefinition(DefinitionPoint) = strdata     'Key char
+                                If Mid(tempDefinition(DefinitionPoint), 1, 1) <> "@" Then
                                     MsgBox("File format error")
                                     Return False
                                 Else
-                                    tempDefinition(CategoryityPoint) = tempDefinition(CategoryityPoint).Remove(0, 1)
+                                    tempDefinition(DefinitionPoint) = tempDefinition(DefinitionPoint).Remove(0, 1)
                                 End If
-                                CategoryityPoint = CategoryityPoint + 1
+                                DefinitionPoint = DefinitionPoint + 1
                             End If
                         End If
                     End If

@@ -58,7 +58,7 @@ Public Class Filter
         Initialed = True
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancle.Click
+    Private Sub btnCancle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancle.Click
         ' FilterEvent 0 tells the caller that no filter was chosen.
         Download.FilterEvent = 0
         Me.Close()
@@ -174,7 +174,7 @@ Public Class Filter
     End Sub
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
+    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
         ' FilterEvent codes: 0 is no filter, 1 is by sample number, 2 is by date and time, and 3
         ' is by temperature range.
         If rbSampleNum.Checked = True Then

@@ -172,11 +172,11 @@ Module GlobalVar
             Return False
         End If
 
-        Dim descret As Integer
+        Dim result As Integer
         Dim inbufArray As Byte() = buf
 
-        descret = ReadPage(2, inbufArray)
-        If descret <> 0 Then
+        result = ReadPage(2, inbufArray)
+        If result <> 0 Then
             MsgBox("Connection error")
             Return False
         End If
@@ -274,21 +274,21 @@ Module GlobalVar
     Public Function GetDeviceSNPW() As Integer
         Dim inputArray As Byte() = New Byte() {}
         ReDim inputArray(0)
-        Dim descret As Integer
+        Dim result As Integer
         If Not WakeUpCmd() Then
             Return 1
         End If
 
-        descret = ReadPage(0, inputArray)
+        result = ReadPage(0, inputArray)
         ' Any non-zero transport result counts as True. The result is 0 on success, 1 if the wake
         ' fails, or 2 if a read fails.
-        If descret Then
+        If result Then
             Return 2
         End If
         GlobalVar.GetInSetting.bData_Page0 = inputArray
 
-        descret = ReadPage(1, inputArray)
-        If descret Then
+        result = ReadPage(1, inputArray)
+        If result Then
             Return 2
         End If
         GlobalVar.GetInSetting.bData_Page1 = inputArray
@@ -300,21 +300,21 @@ Module GlobalVar
         Dim inputArray As Byte() = New Byte() {}
         ReDim inputArray(0)
 
-        Dim descret As Integer
+        Dim result As Integer
 
         If Not WakeUpCmd() Then
             Return 1
         End If
 
-        descret = ReadPage(0, inputArray)
-        If descret Then
+        result = ReadPage(0, inputArray)
+        If result Then
             Return 2
 
         End If
         GlobalVar.GetInSetting.bData_Page0 = inputArray
 
-        descret = ReadPage(1, inputArray)
-        If descret Then
+        result = ReadPage(1, inputArray)
+        If result Then
             Return 2
         End If
         GlobalVar.GetInSetting.bData_Page1 = inputArray
@@ -389,19 +389,19 @@ Module GlobalVar
     End Sub
 
     Public Sub SetDateTime()
-        Dim _DateTime As Byte = 0
+        Dim _timezone As Byte = 0
         Dim _timezoneM As Integer = 0
         If SetOutSetting.iTimeZoneH < 0 Then
-            _DateTime = (Math.Abs(SetOutSetting.iTimeZoneH) And &HF) Or &H80
+            _timezone = (Math.Abs(SetOutSetting.iTimeZoneH) And &HF) Or &H80
         Else
-            _DateTime = (SetOutSetting.iTimeZoneH And &HF)
+            _timezone = (SetOutSetting.iTimeZoneH And &HF)
         End If
         ' Dividing by 15 and converting to Integer rounds to the nearest quarter hour. 30 min
         ' becomes 2, which is placed in bits 4..6.
         _timezoneM = SetOutSetting.iTimeZoneM / 15
         _timezoneM = CByte(_timezoneM << 4)
-        _DateTime = CByte(_DateTime Or _timezoneM)
-        GlobalVar.SetOutSetting.bData_Page1(46) = _DateTime
+        _timezone = CByte(_timezone Or _timezoneM)
+        GlobalVar.SetOutSetting.bData_Page1(46) = _timezone
         ' Each field is written as two BCD digits into one byte, so the values must lie in 0..99.
         IntToHex(SetOutSetting.iYear, GlobalVar.SetOutSetting.bData_Page1(45))
         IntToHex(SetOutSetting.iMon, GlobalVar.SetOutSetting.bData_Page1(44))
@@ -919,9 +919,9 @@ Module GlobalVar
     Public Function SaveLastPage() As Boolean
         Dim inputArray As Byte() = New Byte() {&H40}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+        Dim result As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
 
-        If descret Then
+        If result Then
             Return False
         End If
 
@@ -939,13 +939,13 @@ Module GlobalVar
     Public Function WakeUpCmd() As Boolean
         Dim inputArray As Byte() = New Byte() {&H0}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = 0
+        Dim result As Integer = 0
 
         ' The wake byte 0x00 is resent for as long as replies fail the checksum. A transport error
         ' clears ComEnable and returns False.
         Do
-            descret = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
-            If descret Then
+            result = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+            If result Then
                 ComEnable = False
                 Return False
             End If
@@ -970,8 +970,8 @@ Module GlobalVar
         End If
         Dim inputArray As Byte() = New Byte() {&H5C, [interval]}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
-        If descret Then
+        Dim result As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+        If result Then
             Return 1
         End If
 
@@ -988,9 +988,9 @@ Module GlobalVar
     Public Function RealTimeStop() As Boolean
         Dim inputArray As Byte() = New Byte() {&H3A}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+        Dim result As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
 
-        If descret = 0 Then
+        If result = 0 Then
 
             ' Success requires the reply to echo 0x3A.
             If Not (&H3A = outputArray(0)) Then
@@ -1006,10 +1006,10 @@ Module GlobalVar
     Public Function GetBatteryStatus() As Byte
         Dim inputArray As Byte() = New Byte() {&H3F}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+        Dim result As Integer = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
         Dim batteryStatus As Byte = 0
 
-        If descret = 0 Then
+        If result = 0 Then
             batteryStatus = outputArray(1)
         Else
             ' 255 stands for a failed exchange, so callers cannot tell it apart from a reported
@@ -1038,12 +1038,12 @@ Module GlobalVar
             outbuf(i + 1) = inbuf(i)
         Next
 
-        Dim descret As Integer
+        Dim result As Integer
         Dim outputArray As Byte() = New Byte(0) {}
-        descret = DataloggerMain.UartDeviceCmd(outbuf, outputArray)
+        result = DataloggerMain.UartDeviceCmd(outbuf, outputArray)
         ' The result is 0 on success, 1 on transport code 1, 2 on a missing echo or transport code
         ' 2 or 3, or 3 for a page other than 0 or 1.
-        If descret = 0 Then
+        If result = 0 Then
             If (page = 0) Then
                 If outputArray(0) <> &H20 Then
                     Return 2
@@ -1053,10 +1053,10 @@ Module GlobalVar
                     Return 2
                 End If
             End If
-        ElseIf descret = 1 Then
+        ElseIf result = 1 Then
 
             Return 1
-        ElseIf descret = 2 Or descret = 3 Then
+        ElseIf result = 2 Or result = 3 Then
             Return 2
         End If
         Return 0
@@ -1069,7 +1069,7 @@ Module GlobalVar
         ' The read command is 0x43 followed by the page number, low byte first.
         Dim inputArray As Byte() = New Byte() {&H43, pageAddress1, pageAddress2}
         Dim outputArray As Byte() = New Byte(0) {}
-        Dim descret As Integer = 0
+        Dim result As Integer = 0
         Dim pageData As Byte()
         Dim index As Integer
 
@@ -1077,12 +1077,12 @@ Module GlobalVar
         ' payload is empty. Only transport code 1 leaves with an error, so a device that keeps
         ' answering badly keeps this loop running.
         Do
-            descret = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
-            If descret = 0 Then
+            result = DataloggerMain.UartDeviceCmd(inputArray, outputArray)
+            If result = 0 Then
                 outbuf = outputArray
-            ElseIf descret = 1 Then
+            ElseIf result = 1 Then
                 Return 1
-            ElseIf descret = 2 Then
+            ElseIf result = 2 Then
                 Continue Do
             End If
             If DataloggerMain.CheckSum(Device2PC, outputArray) Then

@@ -80,12 +80,12 @@ Public Class Report
         End If
 
 
-        Dim ReportID3 As New Microsoft.Reporting.WinForms.ReportParameter("Title", Download.labTableTitle.Text + Download.txtTableTitle.Text)
+        Dim Title As New Microsoft.Reporting.WinForms.ReportParameter("Title", Download.labTableTitle.Text + Download.txtTableTitle.Text)
         Dim Origin As New Microsoft.Reporting.WinForms.ReportParameter("Origin", Download.strOrigin)
         Dim Destin As New Microsoft.Reporting.WinForms.ReportParameter("Destin", Download.strDestin)
 
         ' Each parameter name has to be declared in the report file.
-        Me.ReportViewer1.LocalReport.SetParameters(ReportID3)
+        Me.ReportViewer1.LocalReport.SetParameters(Title)
         Me.ReportViewer1.LocalReport.SetParameters(Origin)
         Me.ReportViewer1.LocalReport.SetParameters(Destin)
 

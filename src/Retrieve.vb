@@ -156,12 +156,12 @@ Public Class Retrieve
 
         ' Byte 0 is the lowest part, byte 1 sits above it and byte 2 above that; for example bytes
         ' 0x10 and 0x02 give 0x0210, which is 528.
-        Dim usByte As Integer = CInt(_ByteArray(2)) << 16 And &HFF0000 Or _ByteArray(1) << 8 And &HFF00 Or _ByteArray(0) And &HFF
-        Dim ucByte As Integer = ByteArray(3)
+        Dim iLastPage As Integer = CInt(_ByteArray(2)) << 16 And &HFF0000 Or _ByteArray(1) << 8 And &HFF00 Or _ByteArray(0) And &HFF
+        Dim iLastPageCount As Integer = ByteArray(3)
 
-        ' Each unit of usByte counts 62 readings and ucByte adds the rest; for example usByte 10
-        ' and ucByte 5 give 625 readings.
-        DownloadPoint = CInt(usByte * 62.0 + ucByte)
+        ' Each unit of iLastPage counts 62 readings and iLastPageCount adds the rest; for example
+        ' iLastPage 10 and iLastPageCount 5 give 625 readings.
+        DownloadPoint = CInt(iLastPage * 62.0 + iLastPageCount)
 
         ' TotalPoint takes the raw count here, before DownloadPoint may be reset to zero below, so
         ' it keeps the device count even when the display shows none.
@@ -190,14 +190,14 @@ Public Class Retrieve
         If RetrieveSetting.bLoggingConfig = &H1 Then
             StartTime = Format(StartTime, "yyyy-MM-dd HH:mm:ss")
         End If
-        Dim Mtext As String = Nothing
+        Dim strStartTime As String = Nothing
         If RetrieveSetting.bLoggingConfig <> &H0 Then
-            Dim now1 As DateTime = StartTime
+            Dim StartNoDelay As DateTime = StartTime
             StartTime = StartTime.AddHours(RetrieveSetting.sDelayHour)
             StartTime = StartTime.AddMinutes(RetrieveSetting.bDelayMinute)
             StartTime = StartTime.AddSeconds(RetrieveSetting.bDelaySecond)
 
-            Mtext = Format(StartTime, "yyyy-MM-dd HH:mm:ss") & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
+            strStartTime = Format(StartTime, "yyyy-MM-dd HH:mm:ss") & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
 
             If RetrieveSetting.bLoggingConfig = &H1 Then
                 ' The delayed start is still in the future, so no readings are counted yet.
@@ -207,36 +207,36 @@ Public Class Retrieve
             ElseIf RetrieveSetting.bLoggingConfig = &H2 Then
                 ' This holds only when the added delay totals zero or less, and then the start
                 ' time is shown as a placeholder.
-                If (now1 >= StartTime) Then
+                If (StartNoDelay >= StartTime) Then
                     DownloadPoint = 0
-                    Mtext = "YYYY-MM-DD HH:MI:SS" & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
+                    strStartTime = "YYYY-MM-DD HH:MI:SS" & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
                 End If
             End If
         Else
-            Mtext = Format(StartTime, "yyyy-MM-dd HH:mm:ss") & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
+            strStartTime = Format(StartTime, "yyyy-MM-dd HH:mm:ss") & timezoneDir & Format(RetrieveSetting.iTimeZoneH, "00") & ":" & Format(RetrieveSetting.iTimeZoneM, "00")
         End If
 
-        txtSt.Text = Mtext
+        txtSt.Text = strStartTime
 
-        Dim mystr As String = ""
+        Dim strAvailable As String = ""
         If RetrieveSetting.bModeOfRec = &H0 Then
             ' Remaining capacity over total capacity; for example 1000 total with 625 recorded
             ' shows "375/1000".
-            mystr = (RetrieveSetting.iTotalPoint - DownloadPoint) & "/" & RetrieveSetting.iTotalPoint
+            strAvailable = (RetrieveSetting.iTotalPoint - DownloadPoint) & "/" & RetrieveSetting.iTotalPoint
         ElseIf RetrieveSetting.bModeOfRec = &H1 Then
             ' A count above capacity is treated as zero, so the line shows full capacity instead
             ' of a negative number.
             If DownloadPoint > RetrieveSetting.iTotalPoint Then
                 DownloadPoint = 0
             End If
-            mystr = (RetrieveSetting.iTotalPoint - DownloadPoint) & "/" & RetrieveSetting.iTotalPoint
+            strAvailable = (RetrieveSetting.iTotalPoint - DownloadPoint) & "/" & RetrieveSetting.iTotalPoint
         ElseIf RetrieveSetting.bModeOfRec = &H2 Then
             ' Remaining readings before the End At limit, out of the limit, followed by the device
             ' capacity.
-            mystr = (RetrieveSetting.lTm - DownloadPoint) & "/" & RetrieveSetting.lTm & " out of possiable " & RetrieveSetting.iTotalPoint
+            strAvailable = (RetrieveSetting.lTm - DownloadPoint) & "/" & RetrieveSetting.lTm & " out of possiable " & RetrieveSetting.iTotalPoint
         End If
 
-        txtNumDataAvailble.Text = mystr
+        txtNumDataAvailble.Text = strAvailable
 
         txtLastDT.Text = Format(lastTime, "yyyy-MM-dd HH:mm:ss")
 

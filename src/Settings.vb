@@ -996,15 +996,15 @@ PassData:
             labNoSample.Text = "62000"
         End If
         WakeUpCmd()
-        Dim T As Byte
-        T = GetBatteryStatus()
-        If T = 0 Then
+        Dim bBattery As Byte
+        bBattery = GetBatteryStatus()
+        If bBattery = 0 Then
             pbarBattery.Value = 1
             labBatteryStatus.Text = "LOW"
-        ElseIf T = 1 Then
+        ElseIf bBattery = 1 Then
             pbarBattery.Value = 50
             labBatteryStatus.Text = "Enough"
-        ElseIf T = 15 Then
+        ElseIf bBattery = 15 Then
             pbarBattery.Value = 100
             labBatteryStatus.Text = "HIGH"
 
@@ -1078,23 +1078,23 @@ PassData:
             If Buf(0) <> &H7D Then ErrorCode = 2
         Loop Until (Buf(0) = &H7D)
 
-        Dim Bt As Integer = 0
-        Dim Ut As UInt16
-        Dim At As Single
+        Dim iReading As Integer = 0
+        Dim usReading As UInt16
+        Dim sTemperature As Single
 
-        Ut = Buf(2)
-        Ut = (Ut << 8) Or Buf(1)
-        wHexToDecInt(Ut, Bt)
+        usReading = Buf(2)
+        usReading = (usReading << 8) Or Buf(1)
+        wHexToDecInt(usReading, iReading)
 
-        At = (Bt / 10) - GetInSetting.iChOffset1
+        sTemperature = (iReading / 10) - GetInSetting.iChOffset1
         If (cbTempUnit.SelectedIndex = 1) Then
-            At = (At * 1.8) + 32
+            sTemperature = (sTemperature * 1.8) + 32
         ElseIf (cbTempUnit.SelectedIndex = 2) Then
-            At = At + 273.15
+            sTemperature = sTemperature + 273.15
         End If
 
 
-        Label9.Text = Format(At, ".#") + unit
+        Label9.Text = Format(sTemperature, ".#") + unit
 
 
         TimeZone = ""

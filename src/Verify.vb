@@ -29,32 +29,32 @@ Public Class Verify
 
     Private Sub txtPwd_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPwd.TextChanged
 
-        Dim ikss As Integer
-        Dim ykss As UInt16
+        Dim iPwdLen As Integer
+        Dim usChar As UInt16
 
-        ikss = Me.txtPwd.TextLength
+        iPwdLen = Me.txtPwd.TextLength
         ' Mid needs a start of at least 1, so empty text, as after the load clear, returns first.
-        If ikss = 0 Then
+        If iPwdLen = 0 Then
             Exit Sub
         End If
         ' Start is the last position, so only the newest character is checked.
-        ykss = Asc(Mid(txtPwd.Text, ikss, ikss))
+        usChar = Asc(Mid(txtPwd.Text, iPwdLen, iPwdLen))
 
         ' Accepted ASCII: underscore, 0-9, A-Z, a-z. Anything else only warns and stays in the
         ' text.
-        If ykss = 95 Then
+        If usChar = 95 Then
 
         Else
 
-            If ykss >= 48 And ykss <= 57 Then
+            If usChar >= 48 And usChar <= 57 Then
 
             Else
 
-                If ykss >= 65 And ykss <= 90 Then
+                If usChar >= 65 And usChar <= 90 Then
 
                 Else
 
-                    If ykss >= 97 And ykss <= 122 Then
+                    If usChar >= 97 And usChar <= 122 Then
 
                     Else
 
