@@ -1,12 +1,8 @@
 Imports Microsoft.Reporting.WinForms
-Imports System
 Imports System.IO
 Imports System.Text
-Imports System.Drawing
-Imports System.Drawing.Image
 Imports System.Drawing.Imaging
 Imports System.Drawing.Printing
-Imports System.Collections.Generic
 
 
 Public Class Report

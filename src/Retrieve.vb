@@ -1,5 +1,3 @@
-Imports SelmeZo.GlobalVar
-
 Public Class Retrieve
 
     Private Const ProductModeString_00 As String = ("Temperature Data Logger")
