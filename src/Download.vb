@@ -468,7 +468,13 @@ Public Class Download
             OriginDT = OriginDT.AddHours(GlobalVar.DownloadSetting.sDelayHour)        'Add DownloadSetting.sDelayHour on OriginDT 
         End If
 
-        '#############  check the time zone ############# 
+        ConvertOriginToDestin()
+    End Sub
+
+    ''' <summary>
+    ''' Sets DestinDT to OriginDT moved from the logger's time zone to this computer's.
+    ''' </summary>
+    Sub ConvertOriginToDestin()
         DestinDT = OriginDT
         ' Destination time = origin - logger hours + system hours. Logger +08 and system +01 move
         ' it back 7 hours. The adjustments run only when the zones differ, and the minute ones
@@ -1562,23 +1568,7 @@ Public Class Download
             Dim strTmpDestin As String = If(GlobalVar.SysTimeZoneH > 0, "+", "")
             If GlobalVar.TotalPoint > GlobalVar.RealPoint Then
                 OriginDT = GlobalVar.MainDataSet.DataTable1.Rows(0)(1)
-                DestinDT = OriginDT
-                If GlobalVar.DownloadSetting.iTimeZoneH <> GlobalVar.SysTimeZoneH Or GlobalVar.DownloadSetting.iTimeZoneM <> GlobalVar.SysTimeZoneM Then
-                    DestinDT = DestinDT.AddHours(-GlobalVar.DownloadSetting.iTimeZoneH)         'Subtract original time zone
-                    DestinDT = DestinDT.AddHours(GlobalVar.SysTimeZoneH)                        'Add customize time zone
-                    If GlobalVar.DownloadSetting.iTimeZoneM <> 0 Or GlobalVar.SysTimeZoneM <> 0 Then
-                        If GlobalVar.DownloadSetting.iTimeZoneH < 0 Then
-                            DestinDT = DestinDT.AddMinutes(GlobalVar.DownloadSetting.iTimeZoneM)
-                        Else
-                            DestinDT = DestinDT.AddMinutes(-GlobalVar.DownloadSetting.iTimeZoneM)   'Subtract original minute
-                        End If
-                        DestinDT = DestinDT.AddMinutes(If(GlobalVar.SysTimeZoneH < 0, -GlobalVar.SysTimeZoneM, GlobalVar.SysTimeZoneM)) 'Add customize time zone on minute, with the sign of its hours
-                    End If
-                    If GlobalVar.SysTimeZoneH > 0 Then
-                        strTmpDestin = "+"
-                    End If
-                    GlobalVar.MainDataSet.DataTable1.Columns(2).ColumnName = strColumnDestination & strTmpDestin & Format(GlobalVar.SysTimeZoneH, "00") & ":" & Format(GlobalVar.SysTimeZoneM, "00")
-                End If
+                ConvertOriginToDestin()
             Else
 
                 GetDateTime()

@@ -145,17 +145,10 @@ Public Class Retrieve
             Exit Sub
         End If
 
-        ' Widening to UShort is required because a Byte shifted left by 8 has its shift count
-        ' masked to 0 and would keep its value unchanged.
-        Dim _ByteArray(2) As UShort
-        _ByteArray(0) = ByteArray(0)
-        _ByteArray(1) = ByteArray(1)
-        _ByteArray(2) = ByteArray(2)
-
-        ' Byte 0 is the lowest part, byte 1 sits above it and byte 2 above that; for example bytes
-        ' 0x10 and 0x02 give 0x0210, which is 528.
-        Dim iLastPage As Integer = CInt(_ByteArray(2)) << 16 And &HFF0000 Or _ByteArray(1) << 8 And &HFF00 Or _ByteArray(0) And &HFF
-        Dim iLastPageCount As Integer = ByteArray(3)
+        ' Bytes 0 to 2 give the last page number, low byte first; byte 3 is its reading count.
+        Dim iLastPage As UInteger
+        Dim iLastPageCount As Integer
+        GetPageAddress(ByteArray, iLastPage, iLastPageCount)
 
         ' Each unit of iLastPage counts 62 readings and iLastPageCount adds the rest; for example
         ' iLastPage 10 and iLastPageCount 5 give 625 readings.
